@@ -1,0 +1,52 @@
+Partial Class FRM_System
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lbl_node As Label
+    Friend WithEvents PictureBox3 As PictureBox
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents LinkLabel_EFSTADienst As LinkLabel
+    Friend WithEvents TextBox_EFSTA_IP As TextBox
+    Friend WithEvents Label9 As Label
+    Friend WithEvents TextBox_AdminFiscal As TextBox
+    Friend WithEvents Panel_FiscalInner As Panel
+    Friend WithEvents FolderBrowserDialog1 As FolderBrowserDialog
+    Friend WithEvents Panel_Rechnung As Panel
+    Friend WithEvents Label12 As Label
+    Friend WithEvents PictureBox5 As PictureBox
+    Friend WithEvents CheckBox_EsBedienteSie As CheckBox
+    Friend WithEvents TextBox_RechnungFusszeile As TextBox
+    Friend WithEvents Label6 As Label
+    Friend WithEvents TextBox_Rechnungskopf As TextBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Panel_Sonstiges As Panel
+    Friend WithEvents Label11 As Label
+    Friend WithEvents PictureBox4 As PictureBox
+    Friend WithEvents Panel_AGFarbe As Panel
+    Friend WithEvents Label16 As Label
+    Friend WithEvents Label15 As Label
+    Friend WithEvents ComboBox_AGSteuer As ComboBox
+    Friend WithEvents ComboBox_AGDrucker As ComboBox
+    Friend WithEvents Label14 As Label
+    Friend WithEvents Label13 As Label
+    Friend WithEvents TextBox_AGName As TextBox
+    Friend WithEvents ComboBox_AGListe As ComboBox
+    Friend WithEvents CheckBox_SOInternerBelegdruck As CheckBox
+    Friend WithEvents Label7 As Label
+    Friend WithEvents CheckBox_SOAnmeldungErforderlich As CheckBox
+    Friend WithEvents Button_SOReset As Button
+    Friend WithEvents PictureBox_Logo As PictureBox
+    Friend WithEvents Button_LogoAendern As Button
+    Friend WithEvents Label10 As Label
+    Friend WithEvents Button_Datensicherung As Button
+    Friend WithEvents Button_Finanzexport As Button
+    Friend WithEvents DataGridView1 As DataGridView
+    Friend WithEvents Button_Update As Button
+    Friend WithEvents Panel_Progressbar As Panel
+    Friend WithEvents CheckBox_Handelsmodus As CheckBox
+    Friend WithEvents Label17 As Label
+    Friend WithEvents TextBox_PaymentLink As TextBox
+    Friend WithEvents ContextMenuStrip_Links As ContextMenuStrip
+    Friend WithEvents GlobalpaymentsToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents Button_ArtGruppenSpeichern As Button
+End Class
