@@ -58,6 +58,8 @@ Partial Class FRM_Hauptform
         Me.Label_IP = New System.Windows.Forms.Label()
         Me.Label_Lizenzlaufzeit = New System.Windows.Forms.Label()
         Me.PrintDialog1 = New System.Windows.Forms.PrintDialog()
+        Me.BackgroundWorkerInternerDruck = New System.ComponentModel.BackgroundWorker()
+        Me.BackgroundWorkerRechnungsDruck = New System.ComponentModel.BackgroundWorker()
         Me.ContextMenuStrip_Benutzer.SuspendLayout()
         Me.Panel_Menue.SuspendLayout()
         Me.Panel_Benutzer.SuspendLayout()
@@ -547,4 +549,6 @@ Partial Class FRM_Hauptform
     Friend WithEvents Label_IP As Windows.Forms.Label
     Friend WithEvents Label_Lizenzlaufzeit As Windows.Forms.Label
     Friend WithEvents PrintDialog1 As Windows.Forms.PrintDialog
+    Friend WithEvents BackgroundWorkerInternerDruck As System.ComponentModel.BackgroundWorker
+    Friend WithEvents BackgroundWorkerRechnungsDruck As System.ComponentModel.BackgroundWorker
 End Class

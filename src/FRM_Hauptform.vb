@@ -540,6 +540,34 @@ Public Class FRM_Hauptform
     End Sub
 
     ''' <summary>
+    ''' Druckt laufend die Küchenbelege aus dem DruckerStack.
+    ''' </summary>
+    Private Sub BackgroundWorkerInternerDruck_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorkerInternerDruck.DoWork
+        Do
+            Try
+                InternerBelegdruck()
+            Catch ex As Exception
+                EventLog("INTERNER DRUCK: " & ex.Message)
+            End Try
+            Threading.Thread.Sleep(200)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Erstellt und druckt laufend die Rechnungen aus dem RechnungsStack.
+    ''' </summary>
+    Private Sub BackgroundWorkerRechnungsDruck_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorkerRechnungsDruck.DoWork
+        Do
+            Try
+                RechnungsdruckAusListe()
+            Catch ex As Exception
+                EventLog("RECHNUNGSDRUCK: " & ex.Message)
+            End Try
+            Threading.Thread.Sleep(200)
+        Loop
+    End Sub
+
+    ''' <summary>
     ''' Set by every button press; 0 after a menu button, the slot number after a slot button.
     ''' </summary>
     Public LastButtonTag As Integer

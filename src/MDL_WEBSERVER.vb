@@ -25,9 +25,9 @@ Module MDL_WEBSERVER
     Private Sub MainRequestLoop()
         listener = New HttpListener()
         For Port As Integer = 9089 To 9099
-            listener.Prefixes.Add("Http://*:" & Port.ToString & "/" & basePath & "/")
+            listener.Prefixes.Add("http://*:" & Port.ToString & "/" & basePath & "/")
         Next
-        listener.Prefixes.Add("Http://*:" & 80 & "/")
+        listener.Prefixes.Add("http://*:" & 80 & "/")
 
         listener.Start()
         Try
