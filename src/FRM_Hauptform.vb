@@ -178,6 +178,7 @@ Public Class FRM_Hauptform
                     ' A demo activation lasts five minutes from now.
                     Benutzer(UserIndex).LizenzlaufzeitBis = Now.AddMinutes(5)
                     AktiviereBenutzerAnfrage()
+                    SchreibeBenutzer()
                 End If
                 Exit Sub
             Else

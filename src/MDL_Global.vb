@@ -5,7 +5,7 @@ Imports System.Net
 Imports System.Net.NetworkInformation
 Imports System.Xml.Serialization
 
-Module MDL_Global
+Public Module MDL_Global
     '********************************************************************************************************************
     '* Globale Daten: Benutzer (Geräte-Slots), Artikel, Artikelgruppen, Tische und die Druck-Warteschlangen
     '********************************************************************************************************************
@@ -400,10 +400,7 @@ Module MDL_Global
     End Sub
 
     Sub TouchBeep()
-        Try
-            Media.SystemSounds.Beep.Play()
-        Catch
-        End Try
+        Beep()
     End Sub
 
     ''' <summary>

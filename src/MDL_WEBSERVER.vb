@@ -175,10 +175,9 @@ Module MDL_WEBSERVER
                         output.Write(encodedBytesToOutput, 0, encodedBytesToOutput.Length)
                         output.Close()
 
+                    Else
+                        response.StatusCode = HttpStatusCode.NotFound
                     End If
-
-
-                    response.StatusCode = HttpStatusCode.NotFound
                 End If
             Catch ex As Exception
                 response.StatusCode = HttpStatusCode.InternalServerError

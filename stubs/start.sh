@@ -5,7 +5,7 @@
 set -e
 ROOT=$(cd "$(dirname "$0")/.." && pwd)
 RUN=${TALVELIA_RUN:-$ROOT/run}
-export LANG=de_AT LC_ALL=de_AT
+export LANG=de_AT LC_ALL=de_AT FONTCONFIG_FILE=${FONTCONFIG_FILE:-$ROOT/stubs/fonts.conf}
 EXE=$ROOT/src/bin/Debug/net48/TalveLia.exe
 [ -f "$EXE" ] || dotnet build "$ROOT/src/TalveLia.vbproj" -nologo -v q
 dotnet build "$ROOT/stubs/EfstaService/EfstaService.vbproj" -nologo -v q >/dev/null

@@ -1,0 +1,35 @@
+Imports Xunit
+
+''' <summary>Job 14: the articles dialog.</summary>
+Public Class ArtikelFormTests
+    Inherits TestBasis
+
+    <Fact>
+    Public Sub Preis_DerKeineZahlIst_WirdNichtGespeichert()
+        ImFenster(Sub()
+                      Dim f As New FRM_Artikel
+                      f.Show()
+                      ' The dialog opens on article 1 of group 1.
+                      f.TextBox_Artikelbezeichnung.Text = "Cola"
+                      f.TextBox_Preis.Text = "3,50"
+                      f.TextBox_Folgeartikel.Text = "234, 236"
+                      f.Button_Speichern.PerformClick()
+                      Assert.Equal(3.5, Artikel(1).Preis)
+                      Assert.Equal("234,236", Artikel(1).Folgeartikel)
+
+                      f.TextBox_Preis.Text = "drei Euro"
+                      ' The program may refuse with its own message box or with an error; either way
+                      ' the price must stay as it was.
+                      Using BeiDialog(Of FRM_MessageBoxOwn)(Sub(m) m.ButtonJa.PerformClick())
+                          Record.Exception(Sub() f.Button_Speichern.PerformClick())
+                      End Using
+                      Assert.Equal(3.5, Artikel(1).Preis)
+                      f.Close()
+                  End Sub)
+
+        NeuLaden()
+
+        Assert.Equal(3.5, Artikel(1).Preis)
+        Assert.Equal("Cola", Artikel(1).Artikelbezeichnung)
+    End Sub
+End Class
