@@ -369,6 +369,7 @@ Partial Public Class FRM_System
 
     Private Sub Button_ArtGruppenSpeichern_Click(sender As Object, e As EventArgs) Handles Button_ArtGruppenSpeichern.Click
         Call TouchBeep()
+        Call SchreibeArtikelgruppen()
         Call BefuelleComboMitArtikelgruppen(ComboBox_AGListe)
 
     ComboBox_AGListe.Text = TextBox_AGName.Text
