@@ -204,7 +204,8 @@ Public Module MDL_Global
         Programmseriennummer.Seriennummer = My.Settings.ProgrammSeriennummer
         PruefeDongle()
         GlobalRegistUrl = "https://www.torlevia.at/FlexXRegistrierung.asp?sn=" & Programmseriennummer.Seriennummer & "&v=" & Versionsnummer
-        Frm_WebbrowserFormular.Show()
+        ' Registrierung; das Formular schließt sich selbst, spätestens nach 20 Sekunden.
+        Frm_WebbrowserFormular.ShowDialog()
     End Sub
 
     '********************************************************************************************************************

@@ -7,7 +7,7 @@ ROOT=$(cd "$(dirname "$0")/.." && pwd)
 RUN=${TALVELIA_RUN:-$ROOT/run}
 export LANG=de_AT LC_ALL=de_AT FONTCONFIG_FILE=${FONTCONFIG_FILE:-$ROOT/stubs/fonts.conf}
 EXE=$ROOT/src/bin/Debug/net48/TalveLia.exe
-[ -f "$EXE" ] || dotnet build "$ROOT/src/TalveLia.vbproj" -nologo -v q
+dotnet build "$ROOT/src/TalveLia.vbproj" -nologo -v q >/dev/null
 dotnet build "$ROOT/stubs/EfstaService/EfstaService.vbproj" -nologo -v q >/dev/null
 dotnet build "$ROOT/stubs/Fernwartung/Fernwartung.vbproj" -nologo -v q >/dev/null
 
@@ -28,5 +28,6 @@ trap 'kill $EFSTA 2>/dev/null' EXIT
 if [ -n "$DISPLAY" ]; then
     mono "$EXE"
 else
-    xvfb-run -a -s "-screen 0 720x1280x24" mono "$EXE"
+    # With a window manager the forms get their activation events, as on the till PC.
+    xvfb-run -a -s "-screen 0 720x1280x24" sh -c 'fluxbox -rc "$1" >/dev/null 2>&1 & exec mono "$0"' "$EXE" "$ROOT/stubs/fluxbox.init"
 fi

@@ -21,7 +21,8 @@ trap 'rm -f "$RESULT"' EXIT
 # A dialog that no test closes would wait for ever: the run is cut off after 15 minutes.
 TEST=(timeout -k 10 900 mono --debug "$RUNNER" tests/bin/Debug/net48/TalveLia.Tests.dll -parallel none -xml "$RESULT" "$@")
 if [ -z "${DISPLAY:-}" ]; then
-    TEST=(xvfb-run -a -s "-screen 0 720x1280x24" "${TEST[@]}")
+    # With a window manager the forms get their activation events, as on the till PC.
+    TEST=(xvfb-run -a -s "-screen 0 720x1280x24" sh -c 'fluxbox -rc "$0" >/dev/null 2>&1 & exec "$@"' "$ROOT/stubs/fluxbox.init" "${TEST[@]}")
 fi
 if [ "$(id -u)" = 0 ] && command -v unshare >/dev/null && unshare -n true 2>/dev/null; then
     TEST=(unshare -n sh -c 'ip link set lo up && exec "$@"' sh "${TEST[@]}")
