@@ -208,7 +208,8 @@ Namespace Limilabs.Client.SMTP
                 For Each box In mail.To
                     message.To.Add(ToAddress(box))
                 Next
-                message.Subject = mail.Subject
+                ' A header holds no line break: one in the subject becomes a space.
+                message.Subject = mail.Subject.Replace(Microsoft.VisualBasic.ControlChars.CrLf, " ").Replace(Microsoft.VisualBasic.ControlChars.Lf, " ").Replace(Microsoft.VisualBasic.ControlChars.Cr, " ")
                 message.SubjectEncoding = Utf8NoBom
                 message.Body = mail.Html
                 message.BodyEncoding = Utf8NoBom
