@@ -29,5 +29,6 @@ if [ -n "$DISPLAY" ]; then
     mono "$EXE"
 else
     # With a window manager the forms get their activation events, as on the till PC.
-    xvfb-run -a -s "-screen 0 720x1280x24" sh -c 'fluxbox -rc "$1" >/dev/null 2>&1 & exec mono "$0"' "$EXE" "$ROOT/stubs/fluxbox.init"
+    cp "$ROOT/stubs/fluxbox.init" "$RUN/fluxbox.init"
+    xvfb-run -a -s "-screen 0 720x1280x24" sh -c 'fluxbox -rc "$1" >/dev/null 2>&1 & exec mono "$0"' "$EXE" "$RUN/fluxbox.init"
 fi

@@ -16,13 +16,16 @@ RUNNER=${PACKAGES%/}/xunit.runner.console/2.9.3/tools/net452/xunit.console.exe
 
 export LANG=de_AT LC_ALL=de_AT FONTCONFIG_FILE=$ROOT/stubs/fonts.conf
 RESULT=$(mktemp)
-trap 'rm -f "$RESULT"' EXIT
+FLUXBOX_RC=
+trap 'rm -f "$RESULT" $FLUXBOX_RC' EXIT
 
 # A dialog that no test closes would wait for ever: the run is cut off after 15 minutes.
 TEST=(timeout -k 10 900 mono --debug "$RUNNER" tests/bin/Debug/net48/TalveLia.Tests.dll -parallel none -xml "$RESULT" "$@")
 if [ -z "${DISPLAY:-}" ]; then
     # With a window manager the forms get their activation events, as on the till PC.
-    TEST=(xvfb-run -a -s "-screen 0 720x1280x24" sh -c 'fluxbox -rc "$0" >/dev/null 2>&1 & exec "$@"' "$ROOT/stubs/fluxbox.init" "${TEST[@]}")
+    FLUXBOX_RC=$(mktemp)
+    cp "$ROOT/stubs/fluxbox.init" "$FLUXBOX_RC"
+    TEST=(xvfb-run -a -s "-screen 0 720x1280x24" sh -c 'fluxbox -rc "$0" >/dev/null 2>&1 & exec "$@"' "$FLUXBOX_RC" "${TEST[@]}")
 fi
 if [ "$(id -u)" = 0 ] && command -v unshare >/dev/null && unshare -n true 2>/dev/null; then
     TEST=(unshare -n sh -c 'ip link set lo up && exec "$@"' sh "${TEST[@]}")
