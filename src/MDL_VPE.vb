@@ -38,8 +38,8 @@ Module MDL_VPE
             End If
         Next
 
-        ' If the first occupied slot has an ID but no printer name, nothing is printed or cleared,
-        ' so that slot stays first in line on every later call.
+        ' A slip with no printer name is dropped, so that it does not hold up the slips behind it.
+        If DruckerCode <> "" And DruckerBez = "" Then DruckerStack(letzteID).ID = ""
         If DruckerCode = "" Or DruckerBez = "" Then Exit Sub
 
 

@@ -58,23 +58,16 @@ Public Class HauptformTests
                                                           Geoeffnet += 1
                                                           f.Close()
                                                       End Sub)
-                          Using BeiDialog(Of FRM_Codebox)(Sub(c) Tippe(c, "9999"))
+                          Using BeiDialog(Of FRM_Codebox)(Sub(c) TippePin(c, "9999"))
                               Haupt.Button_Artikel.PerformClick()
                           End Using
                           Assert.Equal(0, Geoeffnet)
 
-                          Using BeiDialog(Of FRM_Codebox)(Sub(c) Tippe(c, "1234"))
+                          Using BeiDialog(Of FRM_Codebox)(Sub(c) TippePin(c, "1234"))
                               Haupt.Button_Artikel.PerformClick()
                           End Using
                           Assert.Equal(1, Geoeffnet)
                       End Using
                   End Sub)
-    End Sub
-
-    Private Shared Sub Tippe(c As FRM_Codebox, Pin As String)
-        For Each Ziffer As Char In Pin
-            CType(c.Controls.Find("Button_" & Ziffer, True)(0), Button).PerformClick()
-        Next
-        c.Button_ok.PerformClick()
     End Sub
 End Class

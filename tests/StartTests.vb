@@ -7,9 +7,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub ErsterStart_LegtDatenverzeichnisUndDatenbankAn_UndLaeuftOhneDongleAlsDemo()
-        ImFenster(Sub()
-                      ProgrammStart()
-                  End Sub)
+        StarteProgramm()
 
         Assert.True(Directory.Exists("c:/TalveLia/tische"))
         Assert.True(Directory.Exists("c:/TalveLia/Berichte"))

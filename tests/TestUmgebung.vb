@@ -46,6 +46,7 @@ Friend Module TestUmgebung
         If LinkAnlegen("c:/TalveLia/WSRV", Path.Combine(Ordner, "C:\TalveLia\WSRV")) <> 0 Then Throw New IOException("symlink C:\TalveLia\WSRV")
         Environment.CurrentDirectory = Ordner
         My.Settings.PasswortErforderlich = False
+        My.Settings.EFSTA_active = False
         NeuLaden()
         Return Ordner
     End Function
@@ -106,15 +107,90 @@ Friend Module TestUmgebung
     ''' under test opens, and runs Aktion on it once. Dispose the returned timer when done.
     ''' </summary>
     Function BeiDialog(Of T As Form)(Aktion As Action(Of T)) As IDisposable
+        Return Beobachte(Function(f) TypeOf f Is T, Sub(f) Aktion(CType(f, T)))
+    End Function
+
+    ''' <summary>Like BeiDialog, for a shown form found by its title (e.g. the box of InputBox).</summary>
+    Function BeiFenster(Titel As String, Aktion As Action(Of Form)) As IDisposable
+        Return Beobachte(Function(f) f.Text = Titel, Aktion)
+    End Function
+
+    ''' <summary>
+    ''' Acts on the form as a user does: once it is in front (Mono ignores Close on a form while another
+    ''' modal form is the active one), or after 3 s without a window manager's activation. Afterwards
+    ''' an empty message is posted: under Mono a Tick runs inside the wait for the next message, so a
+    ''' dialog closed in a Tick is only noticed when a message comes.
+    ''' </summary>
+    Private Function Beobachte(Passt As Func(Of Form, Boolean), Aktion As Action(Of Form)) As IDisposable
         Dim Uhr As New Windows.Forms.Timer With {.Interval = 100}
+        Dim Gesehen As Integer = 0
         AddHandler Uhr.Tick, Sub()
-                                 Dim Gefunden As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible)
+                                 Dim Gefunden As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso Passt(f))
                                  If Gefunden Is Nothing Then Exit Sub
+                                 Gesehen += 1
+                                 If Form.ActiveForm IsNot Gefunden AndAlso Gesehen < 30 Then Exit Sub
                                  Uhr.Stop()
                                  Aktion(Gefunden)
+                                 Vermittler.BeginInvoke(New MethodInvoker(Sub()
+                                                                          End Sub))
                              End Sub
         Uhr.Start()
         Return Uhr
+    End Function
+
+    ''' <summary>
+    ''' The program's start (ProgrammStart) on the window thread; its registration window is closed
+    ''' as soon as it shows, as when the vendor's page has loaded (here it never loads).
+    ''' </summary>
+    Sub StarteProgramm()
+        ImFenster(Sub()
+                      Using BeiDialog(Of Frm_WebbrowserFormular)(Sub(w) w.Close())
+                          ProgrammStart()
+                      End Using
+                  End Sub)
+    End Sub
+
+    ''' <summary>Types the PIN on the code box's keys and confirms it.</summary>
+    Sub TippePin(c As FRM_Codebox, Pin As String)
+        For Each Ziffer As Char In Pin
+            CType(c.Controls.Find("Button_" & Ziffer, True)(0), Button).PerformClick()
+        Next
+        c.Button_ok.PerformClick()
+    End Sub
+
+    ''' <summary>A click as the user makes it, also on controls without PerformClick (a check box toggles).</summary>
+    Sub Klicke(c As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Waits until the condition holds (the window thread keeps working meanwhile); fails after the time.</summary>
+    Sub WarteBis(Bedingung As Func(Of Boolean), Was As String, Optional Sekunden As Double = 15)
+        Dim Ende As DateTime = Now.AddSeconds(Sekunden)
+        While Not Bedingung()
+            If Now > Ende Then Throw New TimeoutException("Gewartet auf: " & Was)
+            If Thread.CurrentThread Is Fensterthread Then Application.DoEvents()
+            Thread.Sleep(50)
+        End While
+    End Sub
+
+    ''' <summary>True when both print workers have taken every slip and invoice from their queues.</summary>
+    Function WarteschlangenLeer() As Boolean
+        Return DruckerStack.All(Function(d) String.IsNullOrEmpty(d.ID)) AndAlso RechnungsStack.All(Function(r) String.IsNullOrEmpty(r.ID))
+    End Function
+
+    ''' <summary>
+    ''' The slips and invoices printed on the printer (spool/&lt;printer&gt;/, oldest first); with Anzahl,
+    ''' waits until that many are there and the print queues are empty.
+    ''' </summary>
+    Function Belege(Drucker As String, Optional Anzahl As Integer = 0) As String()
+        Dim Ordner As String = Path.Combine("spool", Drucker)
+        Dim Dateien As Func(Of String()) = Function() If(Directory.Exists(Ordner), Directory.GetFiles(Ordner).OrderBy(Function(f) f).ToArray(), New String() {})
+        If Anzahl > 0 Then
+            WarteBis(Function() Dateien().Length >= Anzahl, Anzahl & " Beleg(e) auf " & Drucker)
+            WarteBis(AddressOf WarteschlangenLeer, "leere Druckwarteschlangen")
+            Thread.Sleep(200)
+        End If
+        Return Dateien().Select(Function(f) File.ReadAllText(f)).ToArray()
     End Function
 
     Private Hauptfenster As FRM_Hauptform
@@ -152,9 +228,18 @@ Public MustInherit Class TestBasis
     Protected ReadOnly Arbeitsordner As String = NeueUmgebung()
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' The slips and invoices of this test are printed into its own folder; what no worker takes
+        ' (a fault) is dropped, so that it does not print in the next test.
+        Try
+            WarteBis(AddressOf WarteschlangenLeer, "leere Druckwarteschlangen", 10)
+        Catch ex As TimeoutException
+            DruckerStack = New DruckerStackDaten(1999) {}
+            RechnungsStack = New RechnungsStackDaten(1999) {}
+        End Try
         ImFenster(Sub()
+                      ' What is open is closed; dialogs already closed stay, as in the program.
                       For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                          If TypeOf f IsNot FRM_Hauptform Then f.Close()
+                          If f.Visible AndAlso TypeOf f IsNot FRM_Hauptform Then f.Close()
                       Next
                   End Sub)
         Environment.CurrentDirectory = Path.GetTempPath()

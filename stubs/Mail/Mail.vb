@@ -223,6 +223,10 @@ Namespace Limilabs.Client.SMTP
                     client.PickupDirectoryLocation = outbox
                     client.Send(message)
                 End Using
+                ' Mono's MailMessage.Dispose leaves the attached files open.
+                For Each attachment In message.Attachments
+                    attachment.Dispose()
+                Next
             End Using
 
             Return New SendMessageResult(outbox)
