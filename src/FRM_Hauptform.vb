@@ -436,7 +436,7 @@ Public Class FRM_Hauptform
     Private Sub MobilenBenuzterTrennenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MobilenBenuzterTrennenToolStripMenuItem.Click
         ' Uses the slot recorded on the last MouseDown on a slot button.
         Dim UserIndex As Integer = LastButtonTag
-        EventLog("REMOVE USER " & LastButtonTag.ToString & " (" & Benutzer(LAST_Port).VonIP & ")")
+        EventLog("REMOVE USER " & LastButtonTag.ToString & " (" & Benutzer(UserIndex).VonIP & ")")
         Benutzer(UserIndex).VonIP = ""
         ' Setting the last access four hours back puts it outside the three-hour window checked
         ' while painting. The slot then shows "frei" at once.

@@ -10,7 +10,7 @@ Public Class BerichtTests
     ''' Opens the reports dialog with the main window's button, as the program does, and runs the
     ''' steps in it (on the report date today); a failure comes back after the dialog is closed.
     ''' </summary>
-    Private Shared Sub ImBerichtsdialog(Schritte As Action(Of FRM_Berichte))
+    Friend Shared Sub ImBerichtsdialog(Schritte As Action(Of FRM_Berichte))
         Dim Fehler As Exception = Nothing
         ImFenster(Sub()
                       Using BeiDialog(Of FRM_Berichte)(Sub(f)
@@ -29,7 +29,7 @@ Public Class BerichtTests
     End Sub
 
     ''' <summary>The report as the preview in the reports dialog shows it.</summary>
-    Private Shared Function Vorschau(f As FRM_Berichte) As String
+    Friend Shared Function Vorschau(f As FRM_Berichte) As String
         Assert.Same(f.Panel_Bericht, BERICHTSReport.Parent)
         Return BERICHTSReport.Controls.OfType(Of TextBox)().Single().Text
     End Function

@@ -201,4 +201,48 @@ Public Class EfstaTests
                   End Sub)
         Assert.True(My.Settings.EFSTA_active)
     End Sub
+
+    <Fact>
+    Public Sub Nullbeleg_UndGedruckterBericht_TragenDenQrCodeDesDienstes_DieVorschauNicht()
+        RichteKasseEin()
+        My.Settings.EFSTA_active = True
+        Using New EfstaDienst()
+            ImFenster(Sub()
+                          Dim f As FRM_System = Fiskalpanel()
+                          ' No printer is installed here: the print dialog is closed as it is and
+                          ' the receipt goes to the default device.
+                          Using BeiFenster("Print", Sub(d) d.Close())
+                              f.Btn_Echtsignatur.PerformClick()
+                          End Using
+                          f.Close()
+                      End Sub)
+            Dim Nullbeleg As String = Belege("Standard", 1).Single()
+            Assert.Matches("(?m)^Nullbeleg\r?$", Nullbeleg)
+            Assert.Matches("(?m)^Kassen-ID: +K1\r?$", Nullbeleg)
+            Assert.Matches("(?m)^EFR Register: +K1\r?$", Nullbeleg)
+            Assert.Matches("(?m)^EFR Version: +\S", Nullbeleg)
+            ' The QR code is the one the service signed for this zero receipt.
+            Dim Signiert As Action(Of String) = Sub(Beleg)
+                                                    Dim Code As String = Regex.Match(Beleg, "\[QR: (_R1-AT1_K1_Nullbeleg\d{12}_[^\]]+)\]").Groups(1).Value
+                                                    Assert.NotEqual("", Code)
+                                                    Assert.Contains(Code, New WebClient().DownloadString("http://127.0.0.1:5618/journal?TT=K1"))
+                                                End Sub
+            Signiert(Nullbeleg)
+
+            StelleRechnung(1, "RECHNUNG BAR", Now, 1)
+            Dim Vorschau As String = ""
+            BerichtTests.ImBerichtsdialog(Sub(b)
+                                              b.ButtonTag.PerformClick()
+                                              Vorschau = BerichtTests.Vorschau(b)
+                                              b.Button_Druck.PerformClick()
+                                          End Sub)
+            Dim Bericht As String = Belege("Drucker", 1).Single()
+            Assert.Contains("EFSTA RKSV aktiv", Bericht)
+            Assert.Matches("(?m)^Kassen-ID: +K1\r?$", Bericht)
+            Signiert(Bericht)
+            Assert.Contains("Tagesbericht", Vorschau)
+            Assert.DoesNotContain("EFSTA", Vorschau)
+            Assert.DoesNotContain("[QR:", Vorschau)
+        End Using
+    End Sub
 End Class

@@ -1,3 +1,4 @@
+Imports System.Net.Sockets
 Imports Xunit
 
 ''' <summary>The main window: device slots (job 2) and the PIN protection of its dialogs (job 4).</summary>
@@ -69,5 +70,59 @@ Public Class HauptformTests
                           Assert.Equal(1, Geoeffnet)
                       End Using
                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Kontextmenue_TrenntEinenOderAlleMobilenBenutzer_SchliessenStopptDenWebserver()
+        RichteKasseEin()
+        With Benutzer(2)
+            .Name = "Bert" : .Aktiv = True : .LizenzlaufzeitBis = Now.AddDays(31) : .LetzterZugriff = Now
+        End With
+        Seite("/bo/tische.html")
+        Seite("/bo/tische.html", 9091, "127.0.0.3")
+        Assert.Contains("NUR 1 BENUTZER PRO PORT", Seite("/bo/tische.html", 9091, "127.0.0.4"))
+
+        ' The menu entry acts on the slot pressed last (its MouseDown).
+        ImFenster(Sub()
+                      Dim Haupt As FRM_Hauptform = ZeigeHauptform()
+                      Loese(Haupt.Button_Benutzer2, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+                      Loese(Haupt.Button_Benutzer2, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0))
+                      Haupt.MobilenBenuzterTrennenToolStripMenuItem.PerformClick()
+                  End Sub)
+        Assert.Equal("", Benutzer(2).VonIP)
+        Assert.Equal("127.0.0.2", Benutzer(1).VonIP)
+        ' Another device may now ask for the slot.
+        Assert.Contains("FREIGABE NOTWENDIG", Seite("/bo/tische.html", 9091, "127.0.0.4"))
+
+        ImFenster(Sub() ZeigeHauptform().AlleMobilenBenutzerTrennenToolStripMenuItem.PerformClick())
+        Assert.Equal("", Benutzer(1).VonIP)
+        Assert.Contains("FREIGABE NOTWENDIG", Seite("/bo/tische.html", Von:="127.0.0.4"))
+
+        ' Schließen: the window's closing stops the web server. The close itself is held back
+        ' after the program's own handler has run, because the tests share this one window (and
+        ' its print workers); the web server is then started again.
+        Dim Grund As CloseReason = CloseReason.None
+        Dim Fehler As Exception = Nothing
+        Try
+            ImFenster(Sub()
+                          Dim Haupt As FRM_Hauptform = ZeigeHauptform()
+                          Dim Zurueckhalten As FormClosingEventHandler = Sub(s, e)
+                                                                             Grund = e.CloseReason
+                                                                             e.Cancel = True
+                                                                         End Sub
+                          AddHandler Haupt.FormClosing, Zurueckhalten
+                          Haupt.ButtonSCHLIESSEN.PerformClick()
+                          RemoveHandler Haupt.FormClosing, Zurueckhalten
+                      End Sub)
+            Fehler = Record.Exception(Sub() Seite("/", 80))
+        Finally
+            If TypeOf Fehler Is SocketException Then
+                Dim Alt As Net.HttpListener = listener
+                StarteWebserver()
+                WarteBis(Function() listener IsNot Alt AndAlso listener.IsListening, "Webserver wieder gestartet")
+            End If
+        End Try
+        Assert.Equal(CloseReason.UserClosing, Grund)
+        Assert.IsType(Of SocketException)(Fehler)
     End Sub
 End Class

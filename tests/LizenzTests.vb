@@ -78,4 +78,40 @@ Public Class LizenzTests
         Assert.False(Benutzer(0).Aktiv)
         Assert.True(IsDemo)
     End Sub
+
+    <Fact>
+    Public Sub Update_OhneNetz_ZeigtDenUpdatefehler_DanachEndetDasProgramm()
+        Dim Ablauf As New List(Of String)
+        ' After the message the program saves its settings and ends (End): the test stops it in
+        ' that save, so that the test run goes on.
+        Dim KeinEnde As Configuration.SettingsSavingEventHandler = Sub(s, e)
+                                                                       Ablauf.Add("Speichern")
+                                                                       Throw New OperationCanceledException("Programmende")
+                                                                   End Sub
+        AddHandler My.Settings.SettingsSaving, KeinEnde
+        Try
+            ImFenster(Sub()
+                          Dim f As New FRM_System
+                          f.Show()
+                          f.ButtonMenueSonstiges.PerformClick()
+                          Using BeiDialog(Of FRM_MessageBoxOwn)(Sub(m)
+                                                                    Ablauf.Add(m.Label_Title.Text & ": " & m.Label_Message.Text)
+                                                                    m.ButtonJa.PerformClick()
+                                                                End Sub)
+                              f.Button_Update.PerformClick()
+                              WarteBis(Function() Ablauf.Contains("Speichern"), "Ende des Downloads", 60)
+                          End Using
+                          f.Close()
+                      End Sub)
+        Finally
+            ' Should the download still be under way, the save stays stopped, or End would end the run.
+            If Ablauf.Contains("Speichern") Then RemoveHandler My.Settings.SettingsSaving, KeinEnde
+            File.Delete(Path.Combine(Path.GetTempPath(), "_TalveLiaSetup.exe"))
+        End Try
+
+        Assert.Equal(2, Ablauf.Count)
+        Assert.StartsWith("Updatefehler: Ein Fehler ist aufgetreten.", Ablauf(0))
+        Assert.Contains("keine Internetverbindung", Ablauf(0))
+        Assert.Equal("Speichern", Ablauf(1))
+    End Sub
 End Class

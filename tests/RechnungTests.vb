@@ -178,4 +178,111 @@ Public Class RechnungTests
         Assert.Equal("Anna", XDocument.Load(Path.Combine(Ordner, "Rechnungen.xml")).Root.Element("Zeile").Element("BedienerName").Value)
         Assert.Equal({"Cola", "Schnitzel"}, XDocument.Load(Path.Combine(Ordner, "Umsaetze.xml")).Root.Elements("Zeile").Select(Function(z) z.Element("Bezeichnung").Value))
     End Sub
+
+    <Fact>
+    Public Sub Einstellungen_KopfFusszeileUndEsBedienteSie_BleibenUndStehenAufDerRechnung()
+        Dim Vorher As Object() = {My.Settings.Rechnungskopf, My.Settings.Rechnungsfuss, My.Settings.EsBedienteSieAndrucken}
+        Dim Kopf As String = "Gasthaus Talve" & vbCrLf & "Hauptplatz 1"
+        Try
+            My.Settings.EsBedienteSieAndrucken = True
+            RichteKasseEin()
+            ImFenster(Sub()
+                          Dim f As New FRM_System
+                          f.Show()
+                          f.ButtonMenueRechnungen.PerformClick()
+                          f.TextBox_Rechnungskopf.Text = Kopf
+                          Loese(f.TextBox_Rechnungskopf, "OnKeyUp", New KeyEventArgs(Keys.D1))
+                          f.TextBox_RechnungFusszeile.Text = "Auf Wiedersehen!"
+                          Loese(f.TextBox_RechnungFusszeile, "OnKeyUp", New KeyEventArgs(Keys.Oem8))
+                          Klicke(f.CheckBox_EsBedienteSie)
+                          f.Close()
+
+                          ' Opened again, the panel shows what was kept.
+                          f = New FRM_System
+                          f.Show()
+                          f.ButtonMenueRechnungen.PerformClick()
+                          Assert.Equal(Kopf, f.TextBox_Rechnungskopf.Text)
+                          Assert.Equal("Auf Wiedersehen!", f.TextBox_RechnungFusszeile.Text)
+                          Assert.False(f.CheckBox_EsBedienteSie.Checked)
+                          f.Close()
+                      End Sub)
+            Assert.Equal(Kopf, My.Settings.Rechnungskopf)
+            Assert.Equal("Auf Wiedersehen!", My.Settings.Rechnungsfuss)
+            Assert.False(My.Settings.EsBedienteSieAndrucken)
+
+            BarRechnungFuerTisch5()
+
+            Dim Rechnung As String = Belege("Kasse").Single()
+            Assert.Matches("(?m)^ *Gasthaus Talve\r?\n *Hauptplatz 1\r?$", Rechnung)
+            Assert.Matches("(?m)^ *Auf Wiedersehen!\r?$", Rechnung)
+            Assert.DoesNotContain("Es bediente Sie", Rechnung)
+        Finally
+            My.Settings.Rechnungskopf = Vorher(0) : My.Settings.Rechnungsfuss = Vorher(1) : My.Settings.EsBedienteSieAndrucken = Vorher(2)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Sonstiges_DatensicherungAlsZip_UndResetLegtDieDatenbankBeiseite()
+        RichteKasseEin()
+        BarRechnungFuerTisch5()
+        Dim Ziel As String = Path.Combine(Arbeitsordner, "Sicherung")
+        Directory.CreateDirectory(Ziel)
+        Dim Vorher As String() = {My.Settings.DatensicherungsPfad, My.Settings.EFSTA_Kassennummer}
+        Dim Meldung As String = ""
+        Dim Ende As Exception = Nothing
+        ' After the reset the program saves its settings and ends (End): the test stops it in that
+        ' save, so that the test run goes on.
+        Dim KeinEnde As Configuration.SettingsSavingEventHandler = Sub(s, e) Throw New OperationCanceledException("Programmende")
+        Try
+            ' The folder dialog opens on the last backup folder; it is confirmed as it is.
+            My.Settings.DatensicherungsPfad = Ziel
+            ImFenster(Sub()
+                          Dim f As New FRM_System
+                          f.Show()
+                          f.ButtonMenueSonstiges.PerformClick()
+                          Using BeiFenster("Browse For Folder", Sub(d) d.DialogResult = DialogResult.OK)
+                              Using BeiDialog(Of FRM_MessageBoxOwn)(Sub(m)
+                                                                        Meldung = m.Label_Message.Text
+                                                                        m.ButtonJa.PerformClick()
+                                                                    End Sub)
+                                  f.Button_Datensicherung.PerformClick()
+                              End Using
+                          End Using
+
+                          ' Admin PIN, the warning, then the code 124578.
+                          AddHandler My.Settings.SettingsSaving, KeinEnde
+                          Dim Bestaetigung As IDisposable = Nothing
+                          Using BeiDialog(Of FRM_Codebox)(Sub(c) TippePin(c, "1234"))
+                              Using BeiDialog(Of FRM_MessageBoxOwn)(Sub(m)
+                                                                        Bestaetigung = BeiDialog(Of FRM_Codebox)(Sub(c) TippePin(c, "124578"))
+                                                                        m.ButtonJa.PerformClick()
+                                                                    End Sub)
+                                  Ende = Record.Exception(Sub() f.Button_SOReset.PerformClick())
+                              End Using
+                          End Using
+                          Bestaetigung?.Dispose()
+                          f.Close()
+                      End Sub)
+        Finally
+            RemoveHandler My.Settings.SettingsSaving, KeinEnde
+            My.Settings.DatensicherungsPfad = Vorher(0) : My.Settings.EFSTA_Kassennummer = Vorher(1)
+        End Try
+
+        Assert.Equal("Die Datensicherung wurde durchgeführt.", Meldung)
+        Using Zip As Compression.ZipArchive = Compression.ZipFile.OpenRead(Directory.GetFiles(Ziel, "*.zip").Single())
+            Dim Eintraege As String() = Zip.Entries.Select(Function(z) z.FullName.Replace("\", "/")).ToArray()
+            Assert.Contains("Umsaetze.mdb", Eintraege)
+            Assert.Contains("TalveLia.log", Eintraege)
+            Assert.Contains("WSRV/start.html", Eintraege)
+        End Using
+
+        Assert.Equal("Programmende", Ende?.Message)
+        Assert.False(File.Exists("c:/TalveLia/Umsaetze.mdb"))
+        Dim Beiseite As String = Directory.GetFiles("c:/TalveLia", "Umsaetze.mdb*").Single()
+        Assert.Matches("Umsaetze\.mdb\d{12}$", Beiseite)
+        Assert.True(New FileInfo(Beiseite).Length > 0)
+        ' The next start creates an empty database.
+        ErstelleDatenbankWennNichtVorhanden()
+        Assert.Empty(Zeilen("SELECT * FROM Rechnungen"))
+    End Sub
 End Class

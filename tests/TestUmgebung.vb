@@ -160,7 +160,12 @@ Friend Module TestUmgebung
 
     ''' <summary>A click as the user makes it, also on controls without PerformClick (a check box toggles).</summary>
     Sub Klicke(c As Control)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        Loese(c, "OnClick", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Raises a control's input event as the user does, e.g. Loese(box, "OnKeyUp", New KeyEventArgs(Keys.A)).</summary>
+    Sub Loese(c As Control, Methode As String, e As EventArgs)
+        GetType(Control).GetMethod(Methode, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
     End Sub
 
     ''' <summary>Waits until the condition holds (the window thread keeps working meanwhile); fails after the time.</summary>

@@ -176,4 +176,20 @@ Public Class WebTests
 
         Assert.Matches("(?m)^1x +Cola\r?$", Belege("Bar", 1).Single())
     End Sub
+
+    <Fact>
+    Public Sub LokalerKanal_ZeigtDieTischeErstWennSlot0AktivIst()
+        RichteKasseEin()
+        Assert.Contains("BENUTZER NICHT VERFÜGBAR", Seite("/bo/tische.html", 9089, "127.0.0.1", "localhost"))
+
+        ' The program activates channel 0 with a licence, which the demo has not: the test does it.
+        Benutzer(0).Aktiv = True : Benutzer(0).LizenzlaufzeitBis = Now.AddDays(31)
+        Dim Tische As String = Seite("/bo/tische.html", 9089, "127.0.0.1", "localhost")
+
+        Assert.Contains("<frameset", Tische)
+        Assert.Contains("src=""tischeheader.html""", Tische)
+        Assert.Contains("src=""tischwahl.html""", Tische)
+        Assert.Equal("127.0.0.1", Benutzer(0).VonIP)
+        Assert.Matches("buchen\.html\?TABLE=1\D", Seite("/bo/tischwahl.html", 9089, "127.0.0.1", "localhost"))
+    End Sub
 End Class
