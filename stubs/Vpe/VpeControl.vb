@@ -111,9 +111,7 @@ Namespace IDEALSoftware.VpeProfessional
         End Sub
 
         Public Sub CloseDoc()
-            _pages = New List(Of List(Of Row))
-            _pages.Add(New List(Of Row))
-            _nHeight = 0
+            OpenDoc()
             _isOpen = False
         End Sub
 
