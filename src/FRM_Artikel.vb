@@ -88,6 +88,9 @@ Public Class FRM_Artikel
     Private Sub ComboBox_AG_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles ComboBox_AG.SelectionChangeCommitted
 
         BefuelleComboMitArtikel(ComboBox_Artikel, ComboBox_AG.SelectedIndex)
+        ' The list now shows the group's first item, so that item is the one in editing.
+        ArtikelInbearbeitung = 1 + ComboBox_AG.SelectedIndex * 100
+        ZeigeArtikelInBearbeitungsForm()
 
     End Sub
 

@@ -114,11 +114,11 @@ Public Class FRM_Berichte
         ' cancels.
         ZeigeBericht("EMAIL")
 
-        ' InputBox returns "" on Cancel. Saving before the check means Cancel also wipes the
-        ' remembered address.
-        My.Settings.EmailEmpfaenger = InputBox("Bitte Empfänger Email eingeben:", "Empfänger-Email", My.Settings.EmailEmpfaenger)
+        ' InputBox returns "" on Cancel; the remembered address is kept then.
+        Dim Empfaenger As String = InputBox("Bitte Empfänger Email eingeben:", "Empfänger-Email", My.Settings.EmailEmpfaenger)
+        If Empfaenger = "" Then Exit Sub
+        My.Settings.EmailEmpfaenger = Empfaenger
         My.Settings.Save()
-        If My.Settings.EmailEmpfaenger = "" Then Exit Sub
 
         Dim AttachFiles(10) As String
         ' Only slot 1 is filled. If the file is missing, the mail still goes out with no
@@ -128,7 +128,7 @@ Public Class FRM_Berichte
         Dim BodyTxt As String = My.Settings.Rechnungskopf
         BodyTxt &= vbCrLf
         BodyTxt &= vbCrLf
-        BodyTxt &= "Sender ID: " & Programmseriennummer.Seriennummer & vbCrLf & My.Settings.Rechnungskopf
+        BodyTxt &= "Sender ID: " & Programmseriennummer.Seriennummer & vbCrLf
         BodyTxt &= "Gesendet am : " & Now.ToString("dd. MMMM yyyy HH:mm") & vbCrLf
         BodyTxt &= "Inhalt: " & GlobalBerichtsDatei & vbCrLf
         BodyTxt &= vbCrLf

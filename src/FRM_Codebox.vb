@@ -102,7 +102,7 @@ Public Class FRM_Codebox
   End Sub
   ''' <summary>
   ''' KeyPreview is on, so this handler sees keys before the focused button does. Enter closes the
-  ''' dialog; every other character is appended to the entry as typed.
+  ''' dialog; a digit is appended to the entry, every other key is ignored.
   ''' </summary>
   Private Sub FRM_Codebox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Me.KeyPress
 
@@ -110,6 +110,7 @@ Public Class FRM_Codebox
       Me.Close()
       Exit Sub
     End If
+    If Not Char.IsDigit(e.KeyChar) Then Exit Sub
 
     GlobalNummernEingabe = GlobalNummernEingabe & e.KeyChar
     Label_Eingabe.Text = Sterne(GlobalNummernEingabe)

@@ -168,12 +168,12 @@ Public Class FRM_Nachdruck
         monat = ComboBox_Monat.SelectedIndex + 1
         tage = Date.DaysInMonth(jahr, monat)
 
-        ' One second before the first day and one second after the last day. BETWEEN is inclusive.
-        ' For February 2024 this is 31.01.2024 23:59:59 to 01.03.2024 00:00:00. The strings are in
+        ' The first second of the first day to the last second of the last day. BETWEEN is inclusive.
+        ' For February 2024 this is 01.02.2024 00:00:00 to 29.02.2024 23:59:59. The strings are in
         ' day.month.year order, so Date.Parse depends on the current culture reading them that
         ' way.
-        datum1 = Date.Parse("01." & monat.ToString("00") & "." & jahr.ToString("0000") & " 00:00:00").AddSeconds(-1)
-        datum2 = Date.Parse(tage.ToString("00") & "." & monat.ToString("00") & "." & jahr.ToString("0000") & " 23:59:59").AddSeconds(1)
+        datum1 = Date.Parse("01." & monat.ToString("00") & "." & jahr.ToString("0000") & " 00:00:00")
+        datum2 = Date.Parse(tage.ToString("00") & "." & monat.ToString("00") & "." & jahr.ToString("0000") & " 23:59:59")
 
 
         ' Jet date literals go between # signs. Newest invoice numbers come first, capped at 10000

@@ -485,6 +485,7 @@ Partial Public Class FRM_System
         ' file therefore falls straight back to "Logo aktivieren".
         If My.Settings.RechnungsLogo Then
             If File.Exists(RechnungsLogoDatei) Then
+                Me.PictureBox_Logo.Image?.Dispose()
                 Me.PictureBox_Logo.Image = Image.FromFile(RechnungsLogoDatei)
                 Me.Button_LogoAendern.Text = "Logo deaktivieren"
             Else
@@ -492,7 +493,7 @@ Partial Public Class FRM_System
                 Me.Button_LogoAendern.Text = "Logo aktivieren"
             End If
         Else
-            If Not (Me.PictureBox_Logo.Image Is Nothing) Then Me.PictureBox_Logo.Image = Nothing
+            If Not (Me.PictureBox_Logo.Image Is Nothing) Then Me.PictureBox_Logo.Image.Dispose() : Me.PictureBox_Logo.Image = Nothing
             Me.Button_LogoAendern.Text = "Logo aktivieren"
         End If
     End Sub

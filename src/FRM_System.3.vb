@@ -83,7 +83,7 @@ Partial Public Class FRM_System
                 If Benutzer(i).LoginPasswort = GlobalNummernEingabe And Benutzer(i).Rechte > 1 Then BerechtigungOk = True
             Next i
 
-            If Not BerechtigungOk And GlobalNummernEingabe <> "213819737111" Then
+            If Not BerechtigungOk Then
                 Call MessageBoxOwn("Erforderliche Rechte fehlen!", "Rechte fehlen", MessageBoxButtons.OK)
                 Exit Sub
             End If
@@ -164,8 +164,13 @@ Partial Public Class FRM_System
     Private Sub Button_Datensicherung_Click(sender As Object, e As EventArgs) Handles Button_Datensicherung.Click
         Call TouchBeep()
 
-        Call Datensicherung()
-        Call MessageBoxOwn("Die Datensicherung wurde durchgeführt.", "Datensicherung", MessageBoxButtons.OK)
+        ' A file that can't be copied throws out of the backup; the form is usable again all the same.
+        Try
+            If Datensicherung() Then Call MessageBoxOwn("Die Datensicherung wurde durchgeführt.", "Datensicherung", MessageBoxButtons.OK)
+        Finally
+            Me.Cursor = Cursors.Default
+            Me.Enabled = True
+        End Try
     End Sub
 
     Private Sub Button_Finanzexport_Click(sender As Object, e As EventArgs) Handles Button_Finanzexport.Click
@@ -181,7 +186,8 @@ Partial Public Class FRM_System
         End If
     End Sub
 
-    Public Sub Datensicherung()
+    ''' <summary>True when the zip file was written.</summary>
+    Public Function Datensicherung() As Boolean
         Dim Freespace As Long
         Dim DatenbankPfad As String
         Dim Files() As String
@@ -247,6 +253,7 @@ Partial Public Class FRM_System
             Try
                 System.IO.Compression.ZipFile.CreateFromDirectory(DatenbankPfad, System.IO.Path.Combine(FolderBrowserDialog1.SelectedPath, Dateiendung), CompressionLevel.Optimal, False, System.Text.Encoding.GetEncoding(850))
                 Call EventLog("Datensicherung " & Dateiendung)
+                Datensicherung = True
             Catch ex As Exception
                 Call MessageBoxOwn("Es ist ein Problem bei der Datensicherung aufgetreten:" & vbCrLf & vbCrLf & ex.Message, "Fehler", MessageBoxButtons.OK)
             End Try
@@ -256,7 +263,7 @@ Partial Public Class FRM_System
 
         Me.Cursor = Cursors.Default
         Me.Enabled = True
-    End Sub
+    End Function
 
 #Region "Update / Upgrade"
 
@@ -304,6 +311,8 @@ Partial Public Class FRM_System
         End With
 
         Try
+            ' A failed download is reported as a failed start; nothing left in the temp folder is run.
+            If e.Error IsNot Nothing Then Throw e.Error
             p.Start()
 
         Catch ex As Exception

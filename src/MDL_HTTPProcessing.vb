@@ -33,7 +33,7 @@ Module MDL_HTTPProcessing
             urlProt = "http://" & Left(RESTURL, RESTURLpos - 1)
         End If
 
-        If Portnummer < 9089 Or LAST_Port > 9099 Then
+        If Portnummer < 9089 Or Portnummer > 9099 Then
             Return StartHTMLSeite(URL)
         End If
 
@@ -480,7 +480,7 @@ Module MDL_HTTPProcessing
 
         For lLauf = 1 To 200 Step 2
             TischSummeStr = ""
-            TischTRStr = TischTRStr & "</tr>"
+            TischTRStr = TischTRStr & "<tr>"
             Select Case Tischliste(lLauf).Status
                 Case 0
                     TischTRStr = TischTRStr & HTML_TableListTD_GREEN.Replace("#TABLE#", lLauf.ToString).Replace("'", Chr(34)).Replace("#TABLELABEL#", Kundestring & lLauf.ToString)
@@ -755,7 +755,7 @@ Module MDL_HTTPProcessing
                         Summe += Tisch(LAST_Port).Menge(i) * Tisch(LAST_Port).Preis(i)
                         For x As Integer = 1 To 1999
                             If RechnungsStack(x).ID = "" Then
-                                RechnungsStack(NextFree).Gesamt += Tisch(User).Preis(i) * Tisch(User).Menge(i)
+                                RechnungsStack(x).Gesamt += Tisch(User).Preis(i) * Tisch(User).Menge(i)
                                 RechnungsStack(x).ID = T_ID
                                 RechnungsStack(x).User = User
                                 RechnungsStack(x).Zahlart = ZahlArt
@@ -791,7 +791,7 @@ Module MDL_HTTPProcessing
                             Summe += (Tisch(LAST_Port).SplitMenge(i) * -1) * Tisch(LAST_Port).Preis(i)
                             For x As Integer = 1 To 1999
                                 If RechnungsStack(x).ID = "" Then
-                                    RechnungsStack(NextFree).Gesamt += Tisch(User).Preis(i) * Tisch(User).Menge(i)
+                                    RechnungsStack(x).Gesamt += Tisch(User).Preis(i) * Tisch(User).SplitMenge(i) * -1
                                     RechnungsStack(x).ID = T_ID
                                     RechnungsStack(x).User = User
                                     RechnungsStack(x).Zahlart = ZahlArt
@@ -822,7 +822,7 @@ Module MDL_HTTPProcessing
                             Summe += Tisch(LAST_Port).SplitMenge(i) * Tisch(LAST_Port).Preis(i)
                             For x As Integer = 1 To 1999
                                 If RechnungsStack(x).ID = "" Then
-                                    RechnungsStack(NextFree).Gesamt += Tisch(User).Preis(i) * Tisch(User).Menge(i)
+                                    RechnungsStack(x).Gesamt += Tisch(User).Preis(i) * Tisch(User).SplitMenge(i)
                                     RechnungsStack(x).ID = T_ID
                                     RechnungsStack(x).User = User
                                     RechnungsStack(x).Zahlart = ZahlArt
@@ -861,7 +861,7 @@ Module MDL_HTTPProcessing
                         Summe += Tisch(LAST_Port).Menge(i) * Tisch(LAST_Port).Preis(i)
                         For x As Integer = 1 To 1999
                             If RechnungsStack(x).ID = "" Then
-                                RechnungsStack(NextFree).Gesamt += Tisch(User).Preis(i) * Tisch(User).Menge(i)
+                                RechnungsStack(x).Gesamt += Tisch(User).Preis(i) * Tisch(User).Menge(i)
                                 RechnungsStack(x).ID = T_ID
                                 RechnungsStack(x).User = User
                                 RechnungsStack(x).Zahlart = ZahlArt

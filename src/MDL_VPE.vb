@@ -388,13 +388,19 @@ Module MDL_VPE
             Dim objcom As New Data.OleDb.OleDbCommand()
 
             ' A busy database gets exactly one retry, after a message box and a two-second wait. A
-            ' second failure throws out of this routine before anything is written or printed.
+            ' second failure throws out of this routine before anything is written or printed; the
+            ' invoice gives its number back, so that the next run stores it as a final invoice.
             Try
                 objcn.Open()
             Catch
                 MsgBox("134 - Datenbank beschäftigt. Bitte klicken Sie auf 'OK' um fortzufahren!", vbInformation + vbOKOnly, "Datenbank beschäftigt")
                 Warte(2)
-                objcn.Open()
+                Try
+                    objcn.Open()
+                Catch
+                    RechnungsStack(letzteID).Rechnungsnummer = 0
+                    Throw
+                End Try
 
             End Try
 
@@ -508,12 +514,14 @@ Module MDL_VPE
             objcom.Parameters.AddWithValue("?", Left(RechnungsStack(letzteID).FiskalText, 254))
             objcom.Parameters.AddWithValue("?", If(RechnungsStack(letzteID).FiskalQRCode, ""))
 
-            ' A failed header insert is reported but not retried. The line rows written above
-            ' remain.
+            ' A failed header insert is retried once after the message and a wait, as the line
+            ' inserts are.
             Try
                 objcom.ExecuteNonQuery()
             Catch ex As Exception
                 MsgBox("149 - Datenbank beschäftigt. Bitte klicken Sie auf 'OK' um fortzufahren!" & vbNewLine & ex.Message, vbInformation + vbOKOnly, "Datenbank beschäftigt")
+                Warte(2)
+                objcom.ExecuteNonQuery()
             End Try
 
             objcn.Close()

@@ -131,13 +131,14 @@ Module MDL_WEBSERVER
 
                     Dim fileContents As String
                     Dim defaultEncoding = Encoding.Default
+                    Dim encodedBytesToOutput As Byte()
 
                     Select Case extension
-                        Case ".PNG", ".JPG", ".GIF" ' Special encoding for image-files.
+                        Case ".PNG", ".JPG", ".GIF" ' Image files are sent as they are.
                             response.ContentEncoding = defaultEncoding
                             response.ContentType = "image/*"
 
-                            fileContents = System.IO.File.ReadAllText(absolutePath, Encoding.Default)
+                            encodedBytesToOutput = System.IO.File.ReadAllBytes(absolutePath)
 
                         Case Else ' For any other request use standard encoding.
 
@@ -152,10 +153,10 @@ Module MDL_WEBSERVER
                             fileContents = fileContents.Replace("  ", "")
 
                             fileContents = fileContents.Replace("#SPERRERECHTSKLICK#", "oncontextmenu=""return false""")
+                            encodedBytesToOutput = defaultEncoding.GetBytes(fileContents)
 
                     End Select
 
-                    Dim encodedBytesToOutput As Byte() = defaultEncoding.GetBytes(fileContents)
                     response.ContentLength64 = encodedBytesToOutput.Length
 
                     Dim output As Stream = response.OutputStream
@@ -180,7 +181,11 @@ Module MDL_WEBSERVER
                     End If
                 End If
             Catch ex As Exception
-                response.StatusCode = HttpStatusCode.InternalServerError
+                ' Once the answer has begun (e.g. the device left in the middle), its status is fixed.
+                Try
+                    response.StatusCode = HttpStatusCode.InternalServerError
+                Catch
+                End Try
 
             Finally
                 response.Close()

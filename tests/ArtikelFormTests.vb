@@ -32,4 +32,26 @@ Public Class ArtikelFormTests
         Assert.Equal(3.5, Artikel(1).Preis)
         Assert.Equal("Cola", Artikel(1).Artikelbezeichnung)
     End Sub
+
+    <Fact>
+    Public Sub Gruppenwechsel_OhneArtikelwahl_LoeschenTrifftDenErstenArtikelDerGruppe()
+        Artikel(1).Artikelbezeichnung = "Cola" : Artikel(1).Preis = 3.5 : Artikel(1).Steuer = SteuerA
+        Artikelgruppen(2).Steuer = SteuerB : Artikelgruppen(2).Drucker = "Bar"
+        ImFenster(Sub()
+                      Dim f As New FRM_Artikel
+                      f.Show()
+                      f.ComboBox_AG.SelectedIndex = 1
+                      Loese(f.ComboBox_AG, "OnSelectionChangeCommitted", EventArgs.Empty)
+                      ' The fields show article 101, the one the list shows.
+                      Assert.Equal("", f.TextBox_Artikelbezeichnung.Text)
+                      f.Button_Loeschen.PerformClick()
+                      f.Close()
+                  End Sub)
+
+        Assert.Equal("Cola", Artikel(1).Artikelbezeichnung)
+        Assert.Equal(3.5, Artikel(1).Preis)
+        Assert.Equal(SteuerA, Artikel(1).Steuer)
+        Assert.Equal(SteuerB, Artikel(101).Steuer)
+        Assert.Equal("Bar", Artikel(101).Drucker)
+    End Sub
 End Class

@@ -69,6 +69,21 @@ Public Class HauptformTests
                           End Using
                           Assert.Equal(1, Geoeffnet)
                       End Using
+
+                      ' On the keyboard only the digits count: Backspace and a letter are ignored.
+                      Using BeiDialog(Of FRM_Artikel)(Sub(f)
+                                                          Geoeffnet += 1
+                                                          f.Close()
+                                                      End Sub)
+                          Using BeiDialog(Of FRM_Codebox)(Sub(c)
+                                                              For Each Taste As Char In "12" & ChrW(8) & "3x4" & ChrW(Keys.Enter)
+                                                                  Loese(c, "OnKeyPress", New KeyPressEventArgs(Taste))
+                                                              Next
+                                                          End Sub)
+                              Haupt.Button_Artikel.PerformClick()
+                          End Using
+                      End Using
+                      Assert.Equal(2, Geoeffnet)
                   End Sub)
     End Sub
 

@@ -229,6 +229,7 @@ Public Class RechnungTests
         Directory.CreateDirectory(Ziel)
         Dim Vorher As String() = {My.Settings.DatensicherungsPfad, My.Settings.EFSTA_Kassennummer}
         Dim Meldung As String = ""
+        Dim Abgelehnt As String = ""
         Dim Ende As Exception = Nothing
         ' After the reset the program saves its settings and ends (End): the test stops it in that
         ' save, so that the test run goes on.
@@ -248,6 +249,20 @@ Public Class RechnungTests
                                   f.Button_Datensicherung.PerformClick()
                               End Using
                           End Using
+
+                          ' The admin prompt takes only the PIN of a user with rights; a wrong confirmation
+                          ' code would stop a reset that got further.
+                          Dim Abbruch As IDisposable = Nothing
+                          Using BeiDialog(Of FRM_Codebox)(Sub(c) TippePin(c, "213819737111"))
+                              Using BeiDialog(Of FRM_MessageBoxOwn)(Sub(m)
+                                                                        Abgelehnt = m.Label_Title.Text
+                                                                        Abbruch = BeiDialog(Of FRM_Codebox)(Sub(c) TippePin(c, "1"))
+                                                                        m.ButtonJa.PerformClick()
+                                                                    End Sub)
+                                  f.Button_SOReset.PerformClick()
+                              End Using
+                          End Using
+                          Abbruch?.Dispose()
 
                           ' Admin PIN, the warning, then the code 124578.
                           AddHandler My.Settings.SettingsSaving, KeinEnde
@@ -276,6 +291,7 @@ Public Class RechnungTests
             Assert.Contains("WSRV/start.html", Eintraege)
         End Using
 
+        Assert.Equal("Rechte fehlen", Abgelehnt)
         Assert.Equal("Programmende", Ende?.Message)
         Assert.False(File.Exists("c:/TalveLia/Umsaetze.mdb"))
         Dim Beiseite As String = Directory.GetFiles("c:/TalveLia", "Umsaetze.mdb*").Single()
@@ -284,5 +300,100 @@ Public Class RechnungTests
         ' The next start creates an empty database.
         ErstelleDatenbankWennNichtVorhanden()
         Assert.Empty(Zeilen("SELECT * FROM Rechnungen"))
+    End Sub
+
+    <Fact>
+    Public Sub Datensicherung_MitGesperrterDatei_LaesstDasFormularBedienbar()
+        Dim Ziel As String = Path.Combine(Arbeitsordner, "Sicherung")
+        Directory.CreateDirectory(Ziel)
+        Dim Vorher As String = My.Settings.DatensicherungsPfad
+        Dim Fehler As Exception = Nothing
+        Try
+            My.Settings.DatensicherungsPfad = Ziel
+            Using Gesperrt As New FileStream("c:/TalveLia/gesperrt.dat", FileMode.Create, FileAccess.ReadWrite, FileShare.None)
+                ImFenster(Sub()
+                              Dim f As New FRM_System
+                              f.Show()
+                              f.ButtonMenueSonstiges.PerformClick()
+                              Using BeiFenster("Browse For Folder", Sub(d) d.DialogResult = DialogResult.OK)
+                                  Fehler = Record.Exception(Sub() f.Button_Datensicherung.PerformClick())
+                              End Using
+                              Assert.True(f.Enabled)
+                              Assert.Equal(Cursors.Default, f.Cursor)
+                              f.Close()
+                          End Sub)
+            End Using
+        Finally
+            My.Settings.DatensicherungsPfad = Vorher
+        End Try
+        Assert.IsType(Of IOException)(Fehler)
+        Assert.Empty(Directory.GetFiles(Ziel))
+    End Sub
+
+    ''' <summary>
+    ''' Stands in for the fiscal service for one request: when the invoice worker connects to
+    ''' 127.0.0.1:5618, runs Aktion and drops the connection (the invoice gets the outage text).
+    ''' </summary>
+    Private Shared Sub BeiDerNaechstenSignatur(Aktion As Action)
+        Dim Dienst As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 5618)
+        Dienst.Start()
+        Dim t As New Threading.Thread(Sub()
+                                          Using Verbindung As Net.Sockets.TcpClient = Dienst.AcceptTcpClient()
+                                              Aktion()
+                                          End Using
+                                          Dienst.Stop()
+                                      End Sub)
+        t.IsBackground = True
+        t.Start()
+    End Sub
+
+    Private Shared Sub Fuehre(SQL As String)
+        Dim cn As Data.OleDb.OleDbConnection = Datenbankverbindung()
+        cn.Open()
+        Try
+            Call New Data.OleDb.OleDbCommand(SQL, cn).ExecuteNonQuery()
+        Finally
+            cn.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DatenbankBeschaeftigt_DieRechnungKommtTrotzdemInDieDatenbank()
+        RichteKasseEin()
+        My.Settings.EFSTA_IP = "127.0.0.1"
+        My.Settings.EFSTA_active = True
+        Dim Log As Func(Of String) = Function()
+                                         Using Leser As New StreamReader(New FileStream("c:/TalveLia/TalveLia.log", FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+                                             Return Leser.ReadToEnd()
+                                         End Using
+                                     End Function
+        Dim Schliesse As Action(Of Form) = Sub(b) b.BeginInvoke(New MethodInvoker(AddressOf b.Close))
+
+        ' The database is gone once the number is drawn; both attempts to open it fail. The next run
+        ' after its return stores the invoice.
+        BeiDerNaechstenSignatur(Sub() File.Move("c:/TalveLia/Umsaetze.mdb", "c:/TalveLia/weg.mdb"))
+        Using BeiFenster("Datenbank beschäftigt", Schliesse)
+            Buche(5, 1)
+            Seite("/bo/tische.html?TABLE=2001")
+            WarteBis(Function() Log().Contains("RECHNUNGSDRUCK:"), "zweiter Fehlschlag")
+        End Using
+        File.Move("c:/TalveLia/weg.mdb", "c:/TalveLia/Umsaetze.mdb")
+        Belege("Kasse", 1)
+
+        ' The header can't be written at the first try (an invoice with the same number is in the way);
+        ' the second try after the message writes it.
+        Fuehre("CREATE UNIQUE INDEX Nummer ON Rechnungen (Rechnungsnummer)")
+        BeiDerNaechstenSignatur(Sub() Fuehre("INSERT INTO Rechnungen (Rechnungsnummer) VALUES (2)"))
+        Using BeiFenster("Datenbank beschäftigt", Sub(b)
+                                                     Fuehre("DELETE FROM Rechnungen WHERE Tisch IS NULL")
+                                                     Schliesse(b)
+                                                 End Sub)
+            Buche(6, 1)
+            Seite("/bo/tische.html?TABLE=2001")
+            Belege("Kasse", 2)
+        End Using
+
+        Assert.Equal({"1 5 3,5", "2 6 3,5"}, Zeilen("SELECT * FROM Rechnungen ORDER BY Rechnungsnummer").Select(Function(z) z("Rechnungsnummer") & " " & z("Tisch") & " " & z("SummeBar")))
+        Assert.Equal({"1 Cola", "2 Cola"}, Zeilen("SELECT * FROM Umsaetze ORDER BY ID").Select(Function(z) z("Rechnungsnummer") & " " & z("Bezeichnung")))
     End Sub
 End Class

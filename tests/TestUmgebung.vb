@@ -165,7 +165,7 @@ Friend Module TestUmgebung
 
     ''' <summary>Raises a control's input event as the user does, e.g. Loese(box, "OnKeyUp", New KeyEventArgs(Keys.A)).</summary>
     Sub Loese(c As Control, Methode As String, e As EventArgs)
-        GetType(Control).GetMethod(Methode, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
+        c.GetType().GetMethod(Methode, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
     End Sub
 
     ''' <summary>Waits until the condition holds (the window thread keeps working meanwhile); fails after the time.</summary>

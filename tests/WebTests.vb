@@ -192,4 +192,20 @@ Public Class WebTests
         Assert.Equal("127.0.0.1", Benutzer(0).VonIP)
         Assert.Matches("buchen\.html\?TABLE=1\D", Seite("/bo/tischwahl.html", 9089, "127.0.0.1", "localhost"))
     End Sub
+
+    <Fact>
+    Public Sub Bild_DownloadAbgebrochen_DerServerLaeuftWeiter()
+        RichteKasseEin()
+        ' A phone leaves in the middle of a large picture: its connection is reset.
+        File.WriteAllBytes("c:/TalveLia/WSRV/gross.jpg", New Byte(30000000) {})
+        Using Verbindung As New Net.Sockets.TcpClient(New Net.IPEndPoint(Net.IPAddress.Parse("127.0.0.2"), 0))
+            Verbindung.Connect(Net.IPAddress.Loopback, 9090)
+            Dim Anfrage As Byte() = Text.Encoding.ASCII.GetBytes("GET /bo/gross.jpg HTTP/1.1" & vbCrLf & "Host: 192.0.2.2:9090" & vbCrLf & vbCrLf)
+            Verbindung.GetStream().Write(Anfrage, 0, Anfrage.Length)
+            Verbindung.GetStream().Read(New Byte(999) {}, 0, 1000)
+            Verbindung.LingerState = New Net.Sockets.LingerOption(True, 0)
+        End Using
+        Threading.Thread.Sleep(2000)
+        Assert.Contains("data-p=""9090""", Seite("/", 80))
+    End Sub
 End Class
