@@ -164,12 +164,13 @@ Partial Public Class FRM_System
     Private Sub Button_Datensicherung_Click(sender As Object, e As EventArgs) Handles Button_Datensicherung.Click
         Call TouchBeep()
 
-        ' A file that can't be copied throws out of the backup; the form is usable again all the same.
         Try
             If Datensicherung() Then Call MessageBoxOwn("Die Datensicherung wurde durchgeführt.", "Datensicherung", MessageBoxButtons.OK)
-        Finally
+        Catch ex As Exception
+            ' A file that can't be copied ends the backup; the form is usable again.
             Me.Cursor = Cursors.Default
             Me.Enabled = True
+            Call MessageBoxOwn("Es ist ein Problem bei der Datensicherung aufgetreten:" & vbCrLf & vbCrLf & ex.Message, "Fehler", MessageBoxButtons.OK)
         End Try
     End Sub
 

@@ -307,7 +307,7 @@ Public Class RechnungTests
         Dim Ziel As String = Path.Combine(Arbeitsordner, "Sicherung")
         Directory.CreateDirectory(Ziel)
         Dim Vorher As String = My.Settings.DatensicherungsPfad
-        Dim Fehler As Exception = Nothing
+        Dim Meldung As String = ""
         Try
             My.Settings.DatensicherungsPfad = Ziel
             Using Gesperrt As New FileStream("c:/TalveLia/gesperrt.dat", FileMode.Create, FileAccess.ReadWrite, FileShare.None)
@@ -316,7 +316,12 @@ Public Class RechnungTests
                               f.Show()
                               f.ButtonMenueSonstiges.PerformClick()
                               Using BeiFenster("Browse For Folder", Sub(d) d.DialogResult = DialogResult.OK)
-                                  Fehler = Record.Exception(Sub() f.Button_Datensicherung.PerformClick())
+                                  Using BeiDialog(Of FRM_MessageBoxOwn)(Sub(m)
+                                                                            Meldung = m.Label_Message.Text
+                                                                            m.ButtonJa.PerformClick()
+                                                                        End Sub)
+                                      f.Button_Datensicherung.PerformClick()
+                                  End Using
                               End Using
                               Assert.True(f.Enabled)
                               Assert.Equal(Cursors.Default, f.Cursor)
@@ -326,7 +331,8 @@ Public Class RechnungTests
         Finally
             My.Settings.DatensicherungsPfad = Vorher
         End Try
-        Assert.IsType(Of IOException)(Fehler)
+        Assert.StartsWith("Es ist ein Problem bei der Datensicherung aufgetreten:", Meldung)
+        Assert.Contains("gesperrt.dat", Meldung)
         Assert.Empty(Directory.GetFiles(Ziel))
     End Sub
 
