@@ -221,6 +221,23 @@ Public Class RechnungTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The backup button of the open settings dialog, its folder dialog confirmed as it opens (on the
+    ''' last backup folder); returns the message the program then shows.
+    ''' </summary>
+    Private Shared Function Datensicherung(f As FRM_System) As String
+        Dim Meldung As String = ""
+        Using BeiFenster("Browse For Folder", Sub(d) d.DialogResult = DialogResult.OK)
+            Using BeiDialog(Of FRM_MessageBoxOwn)(Sub(m)
+                                                      Meldung = m.Label_Message.Text
+                                                      m.ButtonJa.PerformClick()
+                                                  End Sub)
+                f.Button_Datensicherung.PerformClick()
+            End Using
+        End Using
+        Return Meldung
+    End Function
+
     <Fact>
     Public Sub Sonstiges_DatensicherungAlsZip_UndResetLegtDieDatenbankBeiseite()
         RichteKasseEin()
@@ -241,14 +258,7 @@ Public Class RechnungTests
                           Dim f As New FRM_System
                           f.Show()
                           f.ButtonMenueSonstiges.PerformClick()
-                          Using BeiFenster("Browse For Folder", Sub(d) d.DialogResult = DialogResult.OK)
-                              Using BeiDialog(Of FRM_MessageBoxOwn)(Sub(m)
-                                                                        Meldung = m.Label_Message.Text
-                                                                        m.ButtonJa.PerformClick()
-                                                                    End Sub)
-                                  f.Button_Datensicherung.PerformClick()
-                              End Using
-                          End Using
+                          Meldung = Datensicherung(f)
 
                           ' The admin prompt takes only the PIN of a user with rights; a wrong confirmation
                           ' code would stop a reset that got further.
@@ -315,14 +325,7 @@ Public Class RechnungTests
                               Dim f As New FRM_System
                               f.Show()
                               f.ButtonMenueSonstiges.PerformClick()
-                              Using BeiFenster("Browse For Folder", Sub(d) d.DialogResult = DialogResult.OK)
-                                  Using BeiDialog(Of FRM_MessageBoxOwn)(Sub(m)
-                                                                            Meldung = m.Label_Message.Text
-                                                                            m.ButtonJa.PerformClick()
-                                                                        End Sub)
-                                      f.Button_Datensicherung.PerformClick()
-                                  End Using
-                              End Using
+                              Meldung = Datensicherung(f)
                               Assert.True(f.Enabled)
                               Assert.Equal(Cursors.Default, f.Cursor)
                               f.Close()
