@@ -347,8 +347,8 @@ Module MDL_HTTPProcessing
                 htmlstring = htmlstring.Replace("#ONLOAD#", "onload=" & Chr(34) & "window.scrollTo({ top: document.body.scrollHeight, behavior: 'auto' })" & Chr(34))
 
             Case "TISCHE.HTML"
-                Dim LetzterX As Integer = querystring("TABLE")
-                Select Case LetzterX
+                Dim Befehl As Integer = querystring("TABLE")
+                Select Case Befehl
 
                     Case 2000
                         ID_ART(LAST_Port) = 0
@@ -360,7 +360,7 @@ Module MDL_HTTPProcessing
                     Case 2001, 2002
                         LadeTisch(LAST_Port, Benutzer(LAST_Port).LetzterTisch)
                         DruckeAlleArtikelNachFertig(LAST_Port)
-                        ErstelleRechnung(LAST_Port, LetzterX)
+                        ErstelleRechnung(LAST_Port, Befehl)
                         TischInhaltRedimen(LAST_Port)
                         Tischliste(Benutzer(LAST_Port).LetzterTisch).Status = 0
                         Tischliste(Benutzer(LAST_Port).LetzterTisch).Summe = 0
@@ -377,7 +377,7 @@ Module MDL_HTTPProcessing
                     Case 2011, 2012
                         LadeTisch(LAST_Port, Benutzer(LAST_Port).LetzterTisch)
                         DruckeAlleArtikelNachFertig(LAST_Port)
-                        ErstelleRechnung(LAST_Port, LetzterX)
+                        ErstelleRechnung(LAST_Port, Befehl)
                         EntferneUndSortiereArtikel(LAST_Port)
                         SetzeTischStatus(LAST_Port)
                         SchreibeTisch(LAST_Port, Benutzer(LAST_Port).LetzterTisch)
@@ -392,7 +392,7 @@ Module MDL_HTTPProcessing
                     Case 3000 'INFOBELEG
                         LadeTisch(LAST_Port, Benutzer(LAST_Port).LetzterTisch)
                         DruckeAlleArtikelNachFertig(LAST_Port)
-                        ErstelleRechnung(LAST_Port, LetzterX)
+                        ErstelleRechnung(LAST_Port, Befehl)
                         SetzeTischStatus(LAST_Port)
                         SchreibeTisch(LAST_Port, Benutzer(LAST_Port).LetzterTisch)
 
@@ -442,10 +442,8 @@ Module MDL_HTTPProcessing
         If Artikelgruppe = 0 Then Artikelgruppe = 1
         Dim ArtikelliStr As String = ""
         Dim I1 As Integer = Artikelgruppe * 100 - 100
-        Dim I2 As Integer = I1 + 1
-        Dim I3 As Integer = I1 + 100
 
-        For i As Integer = I2 To I3 Step 2
+        For i As Integer = I1 + 1 To I1 + 100 Step 2
             ArtikelliStr = ArtikelliStr & "<tr>"
             If Artikel(i).Artikelbezeichnung = "" Then
                 ArtikelliStr = ArtikelliStr & HTML_Artikel_BUTTON.Replace("<a href='gebuchteartikel.html?ART=#ARTNR#' target='gebuchteartikel'>", "").Replace("</a>", "").Replace("#COLOR#", Artikel(i).Farbe).Replace("'", Chr(34)).Replace("#ARTNR#", i.ToString).Replace("#ARTNAME#", Artikel(i).Tastenbezeichnung)
@@ -526,7 +524,7 @@ Module MDL_HTTPProcessing
         Dim ArtikelColor As String
         Dim ArtikelString As String
         Dim ArtikelMenge As Integer
-        Dim NeuerPreis As Double = 0
+        Dim Teilbetrag As Double = 0
         Dim LaufFarbe(2) As String
         LaufFarbe(0) = "#000000"
         LaufFarbe(1) = "#333333"
@@ -568,9 +566,9 @@ Module MDL_HTTPProcessing
                     htmlstring = htmlstring.Replace("#PR_ARTIKEL#", "-")
                     htmlstring = htmlstring.Replace("#PR_ARTIKELPREIS#", "0")
                     If Tisch(user).Menge(i) < 0 Then
-                        NeuerPreis += (Tisch(user).SplitMenge(i) * -1) * Tisch(user).Preis(i)
+                        Teilbetrag += (Tisch(user).SplitMenge(i) * -1) * Tisch(user).Preis(i)
                     Else
-                        NeuerPreis += Tisch(user).SplitMenge(i) * Tisch(user).Preis(i)
+                        Teilbetrag += Tisch(user).SplitMenge(i) * Tisch(user).Preis(i)
                     End If
                 End If
 
@@ -586,7 +584,7 @@ Module MDL_HTTPProcessing
         Next
         htmlstring = htmlstring.Replace("#ALLART#", ArtikelListe)
         htmlstring = htmlstring.Replace("#GESAMT#", FormatNumber(ArtikelGesamt, 2))
-        htmlstring = htmlstring.Replace("#TEILBETRAG#", FormatNumber(NeuerPreis, 2))
+        htmlstring = htmlstring.Replace("#TEILBETRAG#", FormatNumber(Teilbetrag, 2))
 
         If Not htmlstring.Contains("#PR_ARTIKEL#") Then htmlstring = htmlstring.Replace("display:none;", "")
 
@@ -687,8 +685,7 @@ Module MDL_HTTPProcessing
         Next
 
         Dim UserPort As Integer = 9089 + user
-        Dim jetzt As DateTime = Now
-        Dim TS As String = jetzt.ToString("HHmmssfff")
+        Dim TS As String = Now.ToString("HHmmssfff")
 
         Try
             For i As Integer = 1 To 200
@@ -745,8 +742,7 @@ Module MDL_HTTPProcessing
 
         Dim T_ID As String = ""
         T_ID = Now.ToString("HHmmssfff") & User.ToString
-        Dim UmsaetzeTABLE As DateTime = Now
-        Dim NextFree As Integer = 0
+        Dim Rechnungsdatum As DateTime = Now
 
         Select Case Befehl
             Case 2001, 2002
@@ -760,7 +756,7 @@ Module MDL_HTTPProcessing
                                 RechnungsStack(x).User = User
                                 RechnungsStack(x).Zahlart = ZahlArt
                                 RechnungsStack(x).Rechnungsnummer = 0
-                                RechnungsStack(x).Datum = UmsaetzeTABLE
+                                RechnungsStack(x).Datum = Rechnungsdatum
                                 RechnungsStack(x).Empfaenger = ""
                                 RechnungsStack(x).Menge = Tisch(User).Menge(i)
                                 RechnungsStack(x).Artikelnummer = Tisch(User).Artikelnummer(i)
@@ -775,7 +771,6 @@ Module MDL_HTTPProcessing
                                 Else
                                     RechnungsStack(x).IsChild = True
                                 End If
-                                NextFree = x
                                 Exit For
                             End If
 
@@ -796,7 +791,7 @@ Module MDL_HTTPProcessing
                                     RechnungsStack(x).User = User
                                     RechnungsStack(x).Zahlart = ZahlArt
                                     RechnungsStack(x).Rechnungsnummer = 0
-                                    RechnungsStack(x).Datum = UmsaetzeTABLE
+                                    RechnungsStack(x).Datum = Rechnungsdatum
                                     RechnungsStack(x).Empfaenger = ""
                                     RechnungsStack(x).Menge = Tisch(User).SplitMenge(i) * -1
                                     RechnungsStack(x).Artikelnummer = Tisch(User).Artikelnummer(i)
@@ -811,7 +806,6 @@ Module MDL_HTTPProcessing
                                     Else
                                         RechnungsStack(x).IsChild = True
                                     End If
-                                    NextFree = x
                                     Exit For
                                 End If
 
@@ -827,7 +821,7 @@ Module MDL_HTTPProcessing
                                     RechnungsStack(x).User = User
                                     RechnungsStack(x).Zahlart = ZahlArt
                                     RechnungsStack(x).Rechnungsnummer = 0
-                                    RechnungsStack(x).Datum = UmsaetzeTABLE
+                                    RechnungsStack(x).Datum = Rechnungsdatum
                                     RechnungsStack(x).Empfaenger = ""
                                     RechnungsStack(x).Menge = Tisch(User).SplitMenge(i)
                                     RechnungsStack(x).Artikelnummer = Tisch(User).Artikelnummer(i)
@@ -842,7 +836,6 @@ Module MDL_HTTPProcessing
                                     Else
                                         RechnungsStack(x).IsChild = True
                                     End If
-                                    NextFree = x
                                     Exit For
                                 End If
 
@@ -866,7 +859,7 @@ Module MDL_HTTPProcessing
                                 RechnungsStack(x).User = User
                                 RechnungsStack(x).Zahlart = ZahlArt
                                 RechnungsStack(x).Rechnungsnummer = 0
-                                RechnungsStack(x).Datum = UmsaetzeTABLE
+                                RechnungsStack(x).Datum = Rechnungsdatum
                                 RechnungsStack(x).Empfaenger = ""
                                 RechnungsStack(x).Menge = Tisch(User).Menge(i)
                                 RechnungsStack(x).Artikelnummer = Tisch(User).Artikelnummer(i)
@@ -881,7 +874,6 @@ Module MDL_HTTPProcessing
                                 Else
                                     RechnungsStack(x).IsChild = True
                                 End If
-                                NextFree = x
                                 Exit For
                             End If
 
@@ -935,11 +927,11 @@ Module MDL_HTTPProcessing
     End Sub
 
     Public Function GeneriereAktionsTastenFuerMarkierteArtikel(htmlstring As String, user As Integer) As String
-        Dim LangeStringVariable As String = " <tr><td width='33%' class='klein'><img src='talvelialogo.png' style='width:220px;'><br>#TISCHNUMMER# #GEBUCHTERARTIKEL#</td><td width='33%' class='RechnungButton'><a href='gebuchteartikel.html?ACTION=MARKMENGE&ARTPLUSMINUS=DEL'><div class='TASTdiv'>ARTIKEL<br>LÖSCHEN</div></a></td><td width='34%' class='FertigButton'><a href='tische.html?TABLE=2000' target='_top'><div class='TASTdiv'>FERTIG</div></a></td></tr><tr><td width='33%' class='FertigButton'><a href='gebuchteartikel.html?ACTION=MARKMENGE&ARTPLUSMINUS=-1'><div class='TASTdiv'>-1 STÜCK<br>(WENIGER)</div></a></td><td width='33%' class='FertigButton'><a href='gebuchteartikel.html?ACTION=MARKMENGE&ARTPLUSMINUS=1'><div class='TASTdiv'>+1 STÜCK<br>(MEHR)</div></a></td><td width='34%' class='RechnungButton'><a href='buchen.html?TABLE=#TABLE#' target='_top'><div class='TASTdiv'>BUCHUNGS-<br>ANSICHT</div></a></td></tr>"
+        Dim AktionsTasten As String = " <tr><td width='33%' class='klein'><img src='talvelialogo.png' style='width:220px;'><br>#TISCHNUMMER# #GEBUCHTERARTIKEL#</td><td width='33%' class='RechnungButton'><a href='gebuchteartikel.html?ACTION=MARKMENGE&ARTPLUSMINUS=DEL'><div class='TASTdiv'>ARTIKEL<br>LÖSCHEN</div></a></td><td width='34%' class='FertigButton'><a href='tische.html?TABLE=2000' target='_top'><div class='TASTdiv'>FERTIG</div></a></td></tr><tr><td width='33%' class='FertigButton'><a href='gebuchteartikel.html?ACTION=MARKMENGE&ARTPLUSMINUS=-1'><div class='TASTdiv'>-1 STÜCK<br>(WENIGER)</div></a></td><td width='33%' class='FertigButton'><a href='gebuchteartikel.html?ACTION=MARKMENGE&ARTPLUSMINUS=1'><div class='TASTdiv'>+1 STÜCK<br>(MEHR)</div></a></td><td width='34%' class='RechnungButton'><a href='buchen.html?TABLE=#TABLE#' target='_top'><div class='TASTdiv'>BUCHUNGS-<br>ANSICHT</div></a></td></tr>"
 
-        LangeStringVariable = LangeStringVariable.Replace("#TABLE#", Benutzer(user).LetzterTisch.ToString)
+        AktionsTasten = AktionsTasten.Replace("#TABLE#", Benutzer(user).LetzterTisch.ToString)
 
-        htmlstring = htmlstring.Replace("#RECHNUNGFERTIGTASTEN#", LangeStringVariable)
+        htmlstring = htmlstring.Replace("#RECHNUNGFERTIGTASTEN#", AktionsTasten)
 
         Dim PreisAendernSTR As String = "<div style='height:10px'></div><table style='display:none;' width=100% padding='5' aling='center'><tr><td><form name='form1' method='GET' action='gebuchteartikel.html'><center>&nbsp;<br>PREIS '#PR_ARTIKEL#':<br><input type=number step='.01' name='PRICE' id='PRICE' style='text-align:center;' value='#PR_ARTIKELPREIS#'>&nbsp;<br><br>Bezeichnung '#PR_ARTIKEL#':<br><input name='ARTTEXT' id='ARTTEXT' style='text-align:center;width:85%;' value='#PR_ARTIKEL#'><div style='height:5;'></div><input class='inputTaste' style='width:50%;height:100px;' type='submit' name='FORMULAR' id='FORMULAR' value='AENDERN'><input type='hidden' name='ACTION' ID='ACTION' value='MARKMENGE'></center></form></td></tr></table>"
 
@@ -1008,8 +1000,7 @@ Module MDL_HTTPProcessing
             RESORT = False
             For i As Integer = 1 To 200
                 If Tisch(user).Menge(i) = 0 And Tisch(user).Artikelnummer(i) <> 0 Then
-                    Dim LauflVar As Integer = i
-                    For x As Integer = LauflVar To 200
+                    For x As Integer = i To 200
                         Tisch(user).Artikelnummer(x) = Tisch(user).Artikelnummer(x + 1)
                         Tisch(user).Artikelbezeichnung(x) = Tisch(user).Artikelbezeichnung(x + 1)
                         Tisch(user).Preis(x) = Tisch(user).Preis(x + 1)
@@ -1059,48 +1050,48 @@ Module MDL_HTTPProcessing
         ReDim RechnungsStackForHTML(2201)
 
         Dim CN As OleDb.OleDbConnection
-        Dim Daka As OleDb.OleDbCommand
-        Dim Dare As OleDb.OleDbDataReader
+        Dim cmd As OleDb.OleDbCommand
+        Dim rdr As OleDb.OleDbDataReader
         CN = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & TalveLia_Datenverzeichnis & "Umsaetze.mdb; Jet OLEDB:Database Password=" & DatenbankPasswort & ";")
-        Daka = New OleDb.OleDbCommand
-        Daka.Connection = CN
-        Daka.CommandText = "SELECT * FROM Rechnungen WHERE Rechnungsnummer=" & Rechnungsnummer.ToString
+        cmd = New OleDb.OleDbCommand
+        cmd.Connection = CN
+        cmd.CommandText = "SELECT * FROM Rechnungen WHERE Rechnungsnummer=" & Rechnungsnummer.ToString
         CN.Open()
-        Dare = Daka.ExecuteReader
-        Do While Dare.Read
-            FiskalText(user) = Dare("FiskalText").ToString
-            FiskalQRCode(user) = Dare("FiskalQRCode_memo").ToString
-            Gast(user) = Dare("Gast_memo").ToString
-            ZAHLART(user) = Dare("Zahlart").ToString
-            BedienerNummer(user) = CInt(Dare("BedienerNummer"))
-            BedienerName(user) = Dare("BedienerName").ToString
+        rdr = cmd.ExecuteReader
+        Do While rdr.Read
+            FiskalText(user) = rdr("FiskalText").ToString
+            FiskalQRCode(user) = rdr("FiskalQRCode_memo").ToString
+            Gast(user) = rdr("Gast_memo").ToString
+            ZAHLART(user) = rdr("Zahlart").ToString
+            BedienerNummer(user) = CInt(rdr("BedienerNummer"))
+            BedienerName(user) = rdr("BedienerName").ToString
         Loop
-        Dare.Close()
+        rdr.Close()
 
-        Daka.Connection = CN
-        Daka.CommandText = "SELECT * FROM Umsaetze WHERE Rechnungsnummer=" & Rechnungsnummer.ToString
-        Dare = Daka.ExecuteReader
-        Do While Dare.Read
-            RechnungsStackForHTML(NextFree).ID = Dare("ID").ToString
+        cmd.Connection = CN
+        cmd.CommandText = "SELECT * FROM Umsaetze WHERE Rechnungsnummer=" & Rechnungsnummer.ToString
+        rdr = cmd.ExecuteReader
+        Do While rdr.Read
+            RechnungsStackForHTML(NextFree).ID = rdr("ID").ToString
             RechnungsStackForHTML(NextFree).User = BedienerNummer(user)
             RechnungsStackForHTML(NextFree).Zahlart = ZAHLART(user)
             RechnungsStackForHTML(NextFree).Rechnungsnummer = Rechnungsnummer
-            RechnungsStackForHTML(NextFree).Datum = Dare("Datum")
+            RechnungsStackForHTML(NextFree).Datum = rdr("Datum")
             RechnungsStackForHTML(NextFree).Empfaenger = Gast(user)
-            RechnungsStackForHTML(NextFree).Menge = Dare("Menge")
-            RechnungsStackForHTML(NextFree).Artikelnummer = Dare("PLU")
-            RechnungsStackForHTML(NextFree).Artikelbezeichnung = Dare("Bezeichnung").ToString
-            RechnungsStackForHTML(NextFree).Preis = Dare("Preis")
-            RechnungsStackForHTML(NextFree).SteuerDesArtikels = Dare("Steuer")
-            RechnungsStackForHTML(NextFree).Tisch = Dare("Tisch")
+            RechnungsStackForHTML(NextFree).Menge = rdr("Menge")
+            RechnungsStackForHTML(NextFree).Artikelnummer = rdr("PLU")
+            RechnungsStackForHTML(NextFree).Artikelbezeichnung = rdr("Bezeichnung").ToString
+            RechnungsStackForHTML(NextFree).Preis = rdr("Preis")
+            RechnungsStackForHTML(NextFree).SteuerDesArtikels = rdr("Steuer")
+            RechnungsStackForHTML(NextFree).Tisch = rdr("Tisch")
             RechnungsStackForHTML(NextFree).FiskalQRCode = FiskalQRCode(user)
             RechnungsStackForHTML(NextFree).FiskalText = FiskalText(user)
-            If Dare("isChild").ToString.ToUpper.Contains("TRUE") Then
+            If rdr("isChild").ToString.ToUpper.Contains("TRUE") Then
                 RechnungsStackForHTML(NextFree).IsChild = True
             End If
             NextFree += 1
         Loop
-        Dare.Close()
+        rdr.Close()
         CN.Close()
 
         If My.Settings.RechnungsLogo = True Then
@@ -1330,34 +1321,34 @@ Module MDL_HTTPProcessing
         ReDim RechnungsStackForHTML(201)
 
         Dim CN As OleDb.OleDbConnection
-        Dim Daka As OleDb.OleDbCommand
-        Dim Dare As OleDb.OleDbDataReader
+        Dim cmd As OleDb.OleDbCommand
+        Dim rdr As OleDb.OleDbDataReader
         CN = New OleDb.OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & TalveLia_Datenverzeichnis & "Umsaetze.mdb; Jet OLEDB:Database Password=" & DatenbankPasswort & ";")
-        Daka = New OleDb.OleDbCommand
-        Daka.Connection = CN
-        Daka.CommandText = "SELECT * FROM Rechnungen WHERE Rechnungsnummer=" & Rechnungsnummer.ToString
+        cmd = New OleDb.OleDbCommand
+        cmd.Connection = CN
+        cmd.CommandText = "SELECT * FROM Rechnungen WHERE Rechnungsnummer=" & Rechnungsnummer.ToString
         CN.Open()
-        Dare = Daka.ExecuteReader
-        Do While Dare.Read
+        rdr = cmd.ExecuteReader
+        Do While rdr.Read
             If Storno = False Then
-                FiskalText = Dare("FiskalText").ToString
-                FiskalQRCode = Dare("FiskalQRCode_memo").ToString
-                Gast = Dare("Gast_memo").ToString
+                FiskalText = rdr("FiskalText").ToString
+                FiskalQRCode = rdr("FiskalQRCode_memo").ToString
+                Gast = rdr("Gast_memo").ToString
             Else
-                Gast = Dare("Gast_memo").ToString & vbNewLine & "GUTSCHRIFT " & vbNewLine & "aus Rechnung " & CLng(Dare("Rechnungsnummer")).ToString & " vom " & CDate(Dare("Datum")).ToString("dd.MM.yyy HH:mm")
+                Gast = rdr("Gast_memo").ToString & vbNewLine & "GUTSCHRIFT " & vbNewLine & "aus Rechnung " & CLng(rdr("Rechnungsnummer")).ToString & " vom " & CDate(rdr("Datum")).ToString("dd.MM.yyy HH:mm")
             End If
 
-            ZAHLART = Dare("Zahlart").ToString
-            BedienerNummer = CInt(Dare("BedienerNummer"))
-            BedienerName = Dare("BedienerName").ToString
+            ZAHLART = rdr("Zahlart").ToString
+            BedienerNummer = CInt(rdr("BedienerNummer"))
+            BedienerName = rdr("BedienerName").ToString
         Loop
-        Dare.Close()
+        rdr.Close()
 
-        Daka.Connection = CN
-        Daka.CommandText = "SELECT * FROM Umsaetze WHERE Rechnungsnummer=" & Rechnungsnummer.ToString
-        Dare = Daka.ExecuteReader
+        cmd.Connection = CN
+        cmd.CommandText = "SELECT * FROM Umsaetze WHERE Rechnungsnummer=" & Rechnungsnummer.ToString
+        rdr = cmd.ExecuteReader
         Dim T_ID = Now.ToString("yyMMddHHmmssfff")
-        Do While Dare.Read
+        Do While rdr.Read
             For i As Integer = 1 To 200
                 If RechnungsStack(i).ID = "" Then
                     RechnungsStack(i).ID = T_ID
@@ -1365,24 +1356,24 @@ Module MDL_HTTPProcessing
                     If user = 0 And Storno = False Then RechnungsStack(i).User = 0
                     RechnungsStack(i).Zahlart = ZAHLART
                     If Storno = False Then RechnungsStack(i).Rechnungsnummer = Rechnungsnummer
-                    If Storno = False Then RechnungsStack(i).Datum = Dare("Datum") Else RechnungsStack(i).Datum = Now
+                    If Storno = False Then RechnungsStack(i).Datum = rdr("Datum") Else RechnungsStack(i).Datum = Now
                     RechnungsStack(i).Empfaenger = Gast
-                    If Storno = False Then RechnungsStack(i).Menge = Dare("Menge") Else RechnungsStack(i).Menge = CDbl(Dare("Menge")) * -1
-                    RechnungsStack(i).Artikelnummer = Dare("PLU")
-                    RechnungsStack(i).Artikelbezeichnung = Dare("Bezeichnung").ToString
-                    RechnungsStack(i).Preis = Dare("Preis")
-                    RechnungsStack(i).SteuerDesArtikels = Dare("Steuer")
-                    RechnungsStack(i).Tisch = Dare("Tisch")
+                    If Storno = False Then RechnungsStack(i).Menge = rdr("Menge") Else RechnungsStack(i).Menge = CDbl(rdr("Menge")) * -1
+                    RechnungsStack(i).Artikelnummer = rdr("PLU")
+                    RechnungsStack(i).Artikelbezeichnung = rdr("Bezeichnung").ToString
+                    RechnungsStack(i).Preis = rdr("Preis")
+                    RechnungsStack(i).SteuerDesArtikels = rdr("Steuer")
+                    RechnungsStack(i).Tisch = rdr("Tisch")
                     RechnungsStack(i).FiskalQRCode = FiskalQRCode
                     RechnungsStack(i).FiskalText = FiskalText
-                    If Dare("isChild").ToString.ToUpper.Contains("TRUE") Then
+                    If rdr("isChild").ToString.ToUpper.Contains("TRUE") Then
                         RechnungsStack(i).IsChild = True
                     End If
                     Exit For
                 End If
             Next
         Loop
-        Dare.Close()
+        rdr.Close()
         CN.Close()
 
     End Sub
@@ -1438,8 +1429,7 @@ Module MDL_HTTPProcessing
         Dim SubID(200) As Integer
 
         Dim Values() As String = Artikel(ArtikelID_mitPopUp).Folgeartikel.Split(",")
-        Dim anzahl As Integer = Values.Count - 1
-        For a As Integer = 0 To anzahl
+        For a As Integer = 0 To Values.Count - 1
             Values(a) = Trim(Values(a))
             SubID(a + 1) = Values(a)
         Next

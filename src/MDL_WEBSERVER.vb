@@ -95,8 +95,6 @@ Module MDL_WEBSERVER
         End Sub
 
         Public Sub ProcessRequest()
-            Dim input As String = context.Request.HttpMethod & " " & context.Request.Url.ToString()
-
             Dim requestedFile As Uri = context.Request.Url
             Dim urlPath As String = requestedFile.GetComponents(UriComponents.Path, UriFormat.SafeUnescaped)
 
