@@ -23,8 +23,6 @@ Module MDL_VPE
         Dim SchriftartBodyGroesse As Integer
         Dim SchriftartSpaltenGroesse As Integer
 
-        Dim MONEY As Double
-
         ' The queue is a fixed array scanned from index 1, so slot 0 is never used. The first
         ' occupied slot decides which slip is printed on this call. Only slips for that one ID and
         ' printer are consumed; slips with the same ID for other printers wait for later calls.
@@ -191,7 +189,7 @@ Module MDL_VPE
         Dim BELEGS_ID As String = ""
         Dim letzteID As Integer = 0
 
-        Dim H1, H2, H3, H4, H5, H6, H7, H8, H9, H10 As Double
+        Dim EFSTA_STEUER_A, EFSTA_STEUER_B, EFSTA_STEUER_C, EFSTA_NETTO_A, EFSTA_NETTO_B, EFSTA_NETTO_C, EFSTA_STEUER_D, EFSTA_STEUER_E, EFSTA_NETTO_D, EFSTA_NETTO_E As Double
 
 
         Dim TestRechnung As Boolean = False
@@ -268,8 +266,7 @@ Module MDL_VPE
         '*************************************************************************************************
         If TestRechnung = True Then
 
-            ' Tax groups for the EFSTA message. The H variables are paired per group as tax / net:
-            ' A = H1/H4, B = H2/H5, C = H3/H6, D = H7/H9, E = H8/H10.
+            ' Tax groups for the EFSTA message: gross, tax and net per group.
             Dim EFSTA_MONEY_A As Double = 0
             Dim EFSTA_MONEY_B As Double = 0
             Dim EFSTA_MONEY_C As Double = 0
@@ -286,32 +283,32 @@ Module MDL_VPE
                         ' The tax contained in a gross amount is gross / (100 + rate) × rate, and
                         ' the net is gross / (100 + rate) × 100. Example: 12.00 at 20% gives tax
                         ' 2.00 and net 10.00.
-                        H1 += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerA) * SteuerA
-                        H4 += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerA) * 100
+                        EFSTA_STEUER_A += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerA) * SteuerA
+                        EFSTA_NETTO_A += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerA) * 100
                     End If
 
                     If RechnungsStack(V).SteuerDesArtikels = SteuerB Then
                         EFSTA_MONEY_B += RechnungsStack(V).Preis * RechnungsStack(V).Menge
-                        H2 += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerB) * SteuerB
-                        H5 += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerB) * 100
+                        EFSTA_STEUER_B += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerB) * SteuerB
+                        EFSTA_NETTO_B += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerB) * 100
                     End If
 
                     If RechnungsStack(V).SteuerDesArtikels = SteuerC Then
                         EFSTA_MONEY_C += RechnungsStack(V).Preis * RechnungsStack(V).Menge
-                        H3 += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerC) * SteuerC
-                        H6 += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerC) * 100
+                        EFSTA_STEUER_C += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerC) * SteuerC
+                        EFSTA_NETTO_C += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerC) * 100
                     End If
 
                     If RechnungsStack(V).SteuerDesArtikels = SteuerD Then
                         EFSTA_MONEY_D += RechnungsStack(V).Preis * RechnungsStack(V).Menge
-                        H7 += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerD) * SteuerD
-                        H9 += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerD) * 100
+                        EFSTA_STEUER_D += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerD) * SteuerD
+                        EFSTA_NETTO_D += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerD) * 100
                     End If
 
                     If RechnungsStack(V).SteuerDesArtikels = SteuerE Then
                         EFSTA_MONEY_E += RechnungsStack(V).Preis * RechnungsStack(V).Menge
-                        H8 += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerE) * SteuerE
-                        H10 += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerE) * 100
+                        EFSTA_STEUER_E += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerE) * SteuerE
+                        EFSTA_NETTO_E += RechnungsStack(V).Preis * RechnungsStack(V).Menge / (100 + SteuerE) * 100
                     End If
                 End If
 
@@ -332,35 +329,35 @@ Module MDL_VPE
             ' A group is listed only when its gross sum is non-zero, so groups not used on this
             ' invoice are left out of TaxA.
             If EFSTA_MONEY_A <> 0 Then
-                EFSTA_Soap_out += "<Tax TaxG='A' Prc='" & SteuerA.ToString & "' Net='" & Replace(Format(H4, "f"), ",", ".") & "' TAmt='" & Replace(Format(H1, "f"), ",", ".") & "' Amt='" & Replace(Format(EFSTA_MONEY_A, "f"), ",", ".") & "'/>"
+                EFSTA_Soap_out += "<Tax TaxG='A' Prc='" & SteuerA.ToString & "' Net='" & Replace(Format(EFSTA_NETTO_A, "f"), ",", ".") & "' TAmt='" & Replace(Format(EFSTA_STEUER_A, "f"), ",", ".") & "' Amt='" & Replace(Format(EFSTA_MONEY_A, "f"), ",", ".") & "'/>"
             End If
 
             If EFSTA_MONEY_B <> 0 Then
-                EFSTA_Soap_out += "<Tax TaxG='B' Prc='" & SteuerB.ToString & "' Net='" & Replace(Format(H5, "f"), ",", ".") & "' TAmt='" & Replace(Format(H2, "f"), ",", ".") & "' Amt='" & Replace(Format(EFSTA_MONEY_B, "f"), ",", ".") & "'/>"
+                EFSTA_Soap_out += "<Tax TaxG='B' Prc='" & SteuerB.ToString & "' Net='" & Replace(Format(EFSTA_NETTO_B, "f"), ",", ".") & "' TAmt='" & Replace(Format(EFSTA_STEUER_B, "f"), ",", ".") & "' Amt='" & Replace(Format(EFSTA_MONEY_B, "f"), ",", ".") & "'/>"
 
             End If
 
             If EFSTA_MONEY_C <> 0 Then
-                EFSTA_Soap_out += "<Tax TaxG='C' Prc='" & SteuerC.ToString & "' Net='" & Replace(Format(H6, "f"), ",", ".") & "' TAmt='" & Replace(Format(H3, "f"), ",", ".") & "' Amt='" & Replace(Format(EFSTA_MONEY_C, "f"), ",", ".") & "'/>"
+                EFSTA_Soap_out += "<Tax TaxG='C' Prc='" & SteuerC.ToString & "' Net='" & Replace(Format(EFSTA_NETTO_C, "f"), ",", ".") & "' TAmt='" & Replace(Format(EFSTA_STEUER_C, "f"), ",", ".") & "' Amt='" & Replace(Format(EFSTA_MONEY_C, "f"), ",", ".") & "'/>"
 
             End If
 
             If EFSTA_MONEY_D <> 0 Then
-                EFSTA_Soap_out += "<Tax TaxG='D' Prc='" & SteuerD.ToString & "' Net='" & Replace(Format(H9, "f"), ",", ".") & "' TAmt='" & Replace(Format(H7, "f"), ",", ".") & "' Amt='" & Replace(Format(EFSTA_MONEY_D, "f"), ",", ".") & "'/>"
+                EFSTA_Soap_out += "<Tax TaxG='D' Prc='" & SteuerD.ToString & "' Net='" & Replace(Format(EFSTA_NETTO_D, "f"), ",", ".") & "' TAmt='" & Replace(Format(EFSTA_STEUER_D, "f"), ",", ".") & "' Amt='" & Replace(Format(EFSTA_MONEY_D, "f"), ",", ".") & "'/>"
 
             End If
 
             If EFSTA_MONEY_E <> 0 Then
-                EFSTA_Soap_out += "<Tax TaxG='E' Prc='" & SteuerE.ToString & "' Net='" & Replace(Format(H10, "f"), ",", ".") & "' TAmt='" & Replace(Format(H8, "f"), ",", ".") & "' Amt='" & Replace(Format(EFSTA_MONEY_E, "f"), ",", ".") & "'/>"
+                EFSTA_Soap_out += "<Tax TaxG='E' Prc='" & SteuerE.ToString & "' Net='" & Replace(Format(EFSTA_NETTO_E, "f"), ",", ".") & "' TAmt='" & Replace(Format(EFSTA_STEUER_E, "f"), ",", ".") & "' Amt='" & Replace(Format(EFSTA_MONEY_E, "f"), ",", ".") & "'/>"
 
             End If
             EFSTA_Soap_out += "</TaxA>" +
             "</ESR>" +
             "</Tra>"
 
-            ' The returned string is not used. The fiscal text and QR code are read from the
-            ' EFSTA_TRAC_ values right after this call.
-            Dim EFSTA_Soap_in As String = SendEFSTA_V2(EFSTA_Soap_out)
+            ' The fiscal text and QR code are read from the EFSTA_TRAC_ values right after this
+            ' call.
+            Call SendEFSTA_V2(EFSTA_Soap_out)
 
             ' The fiscal data is stored only on the first slot. The print loop takes the first
             ' non-empty FiskalText among the invoice lines, which is that slot, because the loop
@@ -404,7 +401,6 @@ Module MDL_VPE
 
             End Try
 
-            Dim TaxGruppe As Integer = 3
             Dim DB_STEUER_A As Double = 0
             Dim DB_STEUER_B As Double = 0
             Dim DB_STEUER_C As Double = 0
@@ -412,8 +408,6 @@ Module MDL_VPE
             Dim DB_STEUER_E As Double = 0
             Dim DB_SUMME As Double = 0
             Dim DB_SUMME_NETTO As Double = 0
-
-            Dim ControlWert As Double = 0
 
             For i As Integer = 1 To 1999
                 ' Lines with quantity 0 are not stored. They add nothing to the totals either.
@@ -423,11 +417,10 @@ Module MDL_VPE
                     ' rate. Example: 2 × 11.00 at 10% gives 20.00.
                     DB_SUMME_NETTO += RechnungsStack(i).Preis / (100 + RechnungsStack(i).SteuerDesArtikels) * 100 * RechnungsStack(i).Menge
 
-                    ControlWert = RechnungsStack(i).SteuerDesArtikels
                     ' Select Case books a line under the first group whose rate matches, and a
                     ' line matching no group under none. These per-group sums are gross amounts,
                     ' not tax amounts.
-                    Select Case ControlWert
+                    Select Case RechnungsStack(i).SteuerDesArtikels
                         Case SteuerA
                             DB_STEUER_A += RechnungsStack(i).Menge * RechnungsStack(i).Preis
                         Case SteuerB
@@ -890,7 +883,7 @@ Module MDL_VPE
                 Dim GesamtLinks As Double = 0
                 ' The EFSTA state is fetched first, so that the version, recorder, register and
                 ' smartcard values printed below come from this call.
-                Dim EFSTA_Soap_in As String = GetEFSTA_STATE_V2()
+                Call GetEFSTA_STATE_V2()
 
                 ' The dialog's result is not checked. The printer name is read from its settings
                 ' whichever button closed it.
@@ -947,7 +940,7 @@ Module MDL_VPE
                 Dim EFSTA_Now As String = Format(Now, "yyMMddHHmmss")
                 EFSTA_Soap_out = "<Tra>" +
                                  "<ESR D=" & dt_str & " TT='" & My.Settings.EFSTA_Kassennummer & "' TN='" & "Nullbeleg" & EFSTA_Now & "'></ESR></Tra>"
-                Dim EFSTA_Soap_in_b As String = SendEFSTA_V2(EFSTA_Soap_out)
+                Call SendEFSTA_V2(EFSTA_Soap_out)
                 ' The QR code comes from EFSTA_TRAC_Code as set by the send just above.
                 .QRCode(GesamtLinks, GesamtOben - 1, GesamtLinks + 4.5, GesamtOben + 5.8, EFSTA_TRAC_Code)
                 GesamtOben += 4
@@ -1100,21 +1093,6 @@ Module MDL_VPE
         Dim AddAfter As DateTime = bis.AddSeconds(1)
 
 
-        Dim BARzahlungen As Double = 0
-        Dim KARTENzahlungen As Double = 0
-
-        Dim Brutto_A As Double = 0
-        Dim Brutto_B As Double = 0
-        Dim Brutto_C As Double = 0
-        Dim Brutto_D As Double = 0
-        Dim Brutto_E As Double = 0
-
-        Dim R_Brutto_A As Double = 0
-        Dim R_Brutto_B As Double = 0
-        Dim R_Brutto_C As Double = 0
-        Dim R_Brutto_D As Double = 0
-        Dim R_Brutto_E As Double = 0
-
         Dim MittelWert_Bestellung As Double = 0
 
 
@@ -1186,7 +1164,7 @@ Module MDL_VPE
 
         objdataread_Historie = objcom_Historie.ExecuteReader()
 
-        Dim IDZaehler As Integer
+        Dim BedienerNr As Integer
 
         While objdataread_Historie.Read
             daten_BarZ += CDbl(objdataread_Historie("SummeBar"))
@@ -1197,9 +1175,9 @@ Module MDL_VPE
             daten_SteuerD += CDbl(objdataread_Historie("SummeD"))
             daten_SteuerE += CDbl(objdataread_Historie("SummeE"))
 
-            IDZaehler = CInt(objdataread_Historie("BedienerNummer"))
+            BedienerNr = CInt(objdataread_Historie("BedienerNummer"))
             ' Per-user totals use the header's gross Preis, indexed by the stored user number.
-            BenutzerSummen(IDZaehler) += CDbl(objdataread_Historie("Preis"))
+            BenutzerSummen(BedienerNr) += CDbl(objdataread_Historie("Preis"))
 
         End While
 
@@ -1254,8 +1232,6 @@ Module MDL_VPE
 
         Dim Zaehler_Artikel As Integer = 1
 
-        Dim FROM_VON As Integer
-        Dim FROM_BIS As Integer
 
         While objdataread_Historie.Read
 
@@ -1290,9 +1266,7 @@ Module MDL_VPE
             ' Zaehler_Artikel onward. The counter grows by one per new key, so the list keeps the
             ' SQL order.
             If Not Gefunden Then
-                FROM_VON = Zaehler_Artikel
-                FROM_BIS = Zaehler_Artikel + 5
-                For i As Integer = FROM_VON To FROM_BIS
+                For i As Integer = Zaehler_Artikel To Zaehler_Artikel + 5
                     If R_Artikel(i) = 0 Then
                         ' Leerstelle
                         R_Artikel(i) = aktArtikel
@@ -1317,7 +1291,6 @@ Module MDL_VPE
         '* Druckausgabe der Summearien für den Bericht
         '*************************************************************************************************
         Dim oben As Double = 0
-        Dim StandardSchriftartSpaltenGroesse As Integer = 12
         Dim StandardSchriftartBodyGroesse As Integer = 10
 
         ' The report control is shared at module level. Any open preview and document must be
@@ -1434,13 +1407,13 @@ Module MDL_VPE
         ' QR code printed at the end depends on this send.
         If My.Settings.EFSTA_active = True And Ausgabe <> "" Then
             'EFSTA starten
-            Dim EFSTA_Soap_in As String = GetEFSTA_STATE_V2()
+            Call GetEFSTA_STATE_V2()
             Dim EFSTA_Soap_out As String = ""
             Dim dt_str As String = "'" & Format(Now, "yyyy-MM-ddTHH:mm:ss") & "'"
             Dim EFSTA_Now As String = Format(Now, "yyMMddHHmmss")
             EFSTA_Soap_out = "<Tra>" +
                              "<ESR D=" & dt_str & " TT='" & My.Settings.EFSTA_Kassennummer & "' TN='" & "Nullbeleg" & EFSTA_Now & "'></ESR></Tra>"
-            Dim EFSTA_Soap_in_b As String = SendEFSTA_V2(EFSTA_Soap_out)
+            Call SendEFSTA_V2(EFSTA_Soap_out)
             ' EFSTA fertig
 
             BERICHTSReport.TextBold = True
@@ -1493,7 +1466,6 @@ Module MDL_VPE
         oben += 0.1
         BERICHTSReport.TextBold = False
 
-        Dim zaehler As Integer
         For i As Integer = 1 To Zaehler_Artikel
             ' Keys whose quantities cancel out to 0, e.g. a sale and its cancellation, are left
             ' out of the list.
