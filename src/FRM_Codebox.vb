@@ -1,5 +1,5 @@
 Public Class FRM_Codebox
-  Private Sub ButtonJa_Click(sender As Object, e As EventArgs) Handles Button_ok.Click
+  Private Sub Button_ok_Click(sender As Object, e As EventArgs) Handles Button_ok.Click
     ' Closes without clearing GlobalNummernEingabe, so the caller can read the entered code
     ' afterwards.
     Me.Close()
@@ -123,8 +123,7 @@ Public Class FRM_Codebox
   Function Sterne(Inhalt As String) As String
     Dim ret As String = ""
     Dim i As Integer
-    Dim Laenge As Integer = Inhalt.Length
-    For i = 1 To Laenge
+    For i = 1 To Inhalt.Length
       ret = ret & "*"
     Next
     Return ret

@@ -11,8 +11,7 @@ Public Class FRM_Farbe
 
 
     Private Sub Panel_Farbe1_Paint(sender As Object, e As PaintEventArgs) Handles Panel_Farbe1.Paint, Panel_Farbe2.Paint, Panel_Farbe3.Paint, Panel_Farbe4.Paint, Panel_Farbe5.Paint, Panel_Farbe6.Paint
-        Dim GetPANEL As Panel = CType(sender, Panel)
-        FarbVerlauf(GetPANEL, e)
+        FarbVerlauf(CType(sender, Panel), e)
     End Sub
 
     Private Sub FRM_Farbe_Load(sender As Object, e As EventArgs) Handles MyBase.Load

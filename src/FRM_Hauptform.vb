@@ -314,7 +314,7 @@ Public Class FRM_Hauptform
         If Benutzer(Index).Aktiv = True Then
 
 
-            e.Graphics.DrawString(btn.Name.ToString, New Font(btn.Font.Name, SchriftGroesse, FontStyle.Regular), Brushes.White, New Point(10 * ScaleFactor, 7 * ScaleFactor))
+            e.Graphics.DrawString(btn.Name, New Font(btn.Font.Name, SchriftGroesse, FontStyle.Regular), Brushes.White, New Point(10 * ScaleFactor, 7 * ScaleFactor))
             If Global_Nutzeranfrage(Index) = True Then
                 e.Graphics.DrawString("erwarte Freigabe", New Font(btn.Font.Name, SchriftGroesse, FontStyle.Regular), Brushes.White, New Point(145 * ScaleFactor, 7 * ScaleFactor))
             Else
@@ -353,7 +353,7 @@ Public Class FRM_Hauptform
             e.Graphics.DrawString(Tage.ToString & "T", New Font(btn.Font.Name, 8, FontStyle.Regular), Brushes.White, New Point(107 * ScaleFactor, 14 * ScaleFactor))
 
         Else
-            e.Graphics.DrawString(btn.Name.ToString, New Font(btn.Font.Name, SchriftGroesse, FontStyle.Regular), Brushes.Gray, New Point(10 * ScaleFactor, 7 * ScaleFactor))
+            e.Graphics.DrawString(btn.Name, New Font(btn.Font.Name, SchriftGroesse, FontStyle.Regular), Brushes.Gray, New Point(10 * ScaleFactor, 7 * ScaleFactor))
         End If
 
     End Sub
@@ -361,7 +361,6 @@ Public Class FRM_Hauptform
     Private Sub ButtonBERICHTE_Click(sender As Object, e As EventArgs) Handles ButtonBERICHTE.Click
         TouchBeep()
         If My.Settings.PasswortErforderlich = True Then
-            Dim Akzeptiert As Boolean = False
             FRM_Codebox.ShowDialog()
 
             Warte(0.2)
@@ -381,7 +380,6 @@ Public Class FRM_Hauptform
     Private Sub ButtonEINSTELLUNGEN_Click(sender As Object, e As EventArgs) Handles ButtonEINSTELLUNGEN.Click
         TouchBeep()
         If My.Settings.PasswortErforderlich = True Then
-            Dim Akzeptiert As Boolean = False
             FRM_Codebox.ShowDialog()
 
             For n = 0 To 10
@@ -470,7 +468,6 @@ Public Class FRM_Hauptform
     Private Sub Button_Artikel_Click(sender As Object, e As EventArgs) Handles Button_Artikel.Click
         TouchBeep()
         If My.Settings.PasswortErforderlich = True Then
-            Dim Akzeptiert As Boolean = False
             FRM_Codebox.ShowDialog()
 
             Warte(0.2)
@@ -487,7 +484,6 @@ Public Class FRM_Hauptform
     Private Sub ButtonNachdruck_Click(sender As Object, e As EventArgs) Handles ButtonNachdruck.Click
         TouchBeep()
         If My.Settings.PasswortErforderlich = True Then
-            Dim Akzeptiert As Boolean = False
             FRM_Codebox.ShowDialog()
 
             Warte(0.2)

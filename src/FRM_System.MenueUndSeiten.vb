@@ -150,7 +150,7 @@ Partial Public Class FRM_System
         TextBox_Kassennummer.Text = My.Settings.EFSTA_Kassennummer
         TextBox_EFSTA_IP.Text = My.Settings.EFSTA_IP
         CheckBox_EFSTAverwenden.Checked = My.Settings.EFSTA_active
-        LinkLabel_EFSTADienst.Text = "http://" + TextBox_EFSTA_IP.Text + ":5618/config"
+        LinkLabel_EFSTADienst.Text = "http://" & TextBox_EFSTA_IP.Text & ":" & EFSTA_Port & "/config"
     End Sub
     Private Sub Button_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles ButtonMenueRechnungen.Paint, ButtonMenueBenutzer.Paint, ButtonMenueFiskal.Paint, ButtonMenueLizenz.Paint, Button_Lizenz_Speichern.Paint, Button_Benutzer_Speichern.Paint, ButtonMenueSonstiges.Paint, Button_Datensicherung.Paint, Button_Finanzexport.Paint, Button_Update.Paint
         Dim Button As Button = sender
@@ -192,7 +192,7 @@ Partial Public Class FRM_System
     ''' <summary>
     ''' Combos open their list on focus and on mouse up, so one touch is enough to choose.
     ''' </summary>
-    Private Sub ComboBox_Benutzer_Druckeroptionen_GotFocus(sender As Object, e As EventArgs) Handles ComboBox_Benutzer_Druckeroptionen.GotFocus, ComboBox_Benutzer_Rechnungsdrucker.GotFocus, ComboBox_Benutzer_Benutzer.GotFocus, ComboBox_Benutzer_Rechte.GotFocus, ComboBox_Anzeige.GotFocus, ComboBox_AGSteuer.GotFocus, ComboBox_AGDrucker.GotFocus, ComboBox_AGListe.GotFocus
+    Private Sub ComboBox_GotFocus(sender As Object, e As EventArgs) Handles ComboBox_Benutzer_Druckeroptionen.GotFocus, ComboBox_Benutzer_Rechnungsdrucker.GotFocus, ComboBox_Benutzer_Benutzer.GotFocus, ComboBox_Benutzer_Rechte.GotFocus, ComboBox_Anzeige.GotFocus, ComboBox_AGSteuer.GotFocus, ComboBox_AGDrucker.GotFocus, ComboBox_AGListe.GotFocus
         Dim ComboBox1 As ComboBox = sender
         ComboBox1.DroppedDown = True
     End Sub

@@ -138,10 +138,10 @@ Partial Public Class FRM_System
 
 #Region "Farbverlauf"
     Private Sub Panel_AGFarbe_Paint(sender As Object, e As PaintEventArgs) Handles Panel_AGFarbe.Paint
-        Dim Button As Panel
+        Dim Panel As Panel
 
-        Button = sender
-        Call FarbVerlauf(Button, e)
+        Panel = sender
+        Call FarbVerlauf(Panel, e)
     End Sub
 #End Region
 
@@ -190,7 +190,7 @@ Partial Public Class FRM_System
     ''' <summary>True when the zip file was written.</summary>
     Public Function Datensicherung() As Boolean
         Dim Freespace As Long
-        Dim DatenbankPfad As String
+        Dim Sicherungsordner As String
         Dim Files() As String
         Dim Path, Pfad, Dateiname, Zielname As String
 
@@ -204,24 +204,24 @@ Partial Public Class FRM_System
             Me.Enabled = False
 
             ' Datenpfad ermitteln
-            Dim xy As DriveInfo
+            Dim Laufwerk As DriveInfo
 
             ' Wenn Ordnerpfad angegeben ist (Laufwerkbuchstabe: ist zweiters Zeichen)
             If Mid(FolderBrowserDialog1.SelectedPath, 2, 1) = ":" Then
-                xy = New DriveInfo(Mid(FolderBrowserDialog1.SelectedPath, 1, 1))
-                Freespace = xy.AvailableFreeSpace
+                Laufwerk = New DriveInfo(Mid(FolderBrowserDialog1.SelectedPath, 1, 1))
+                Freespace = Laufwerk.AvailableFreeSpace
 
             End If
 
             ' Datensicherung
-            DatenbankPfad = System.IO.Path.Combine(System.IO.Path.GetTempPath, "FlexXSicherung")
+            Sicherungsordner = System.IO.Path.Combine(System.IO.Path.GetTempPath, "FlexXSicherung")
 
             Try
-                Directory.Delete(DatenbankPfad, True)
+                Directory.Delete(Sicherungsordner, True)
             Catch ex As Exception
 
             End Try
-            If Not Directory.Exists(DatenbankPfad) Then Directory.CreateDirectory(DatenbankPfad)
+            If Not Directory.Exists(Sicherungsordner) Then Directory.CreateDirectory(Sicherungsordner)
 
             Files = Directory.GetFiles(TalveLia_Datenverzeichnis, "*.*", SearchOption.AllDirectories)
 
@@ -237,23 +237,23 @@ Partial Public Class FRM_System
                     Zielname = System.IO.Path.GetFileName(Dateiname)
                     Dim X As String = Strings.Left(Dateiname, Len(Dateiname) - Len(Zielname))
 
-                    If Not Directory.Exists(System.IO.Path.Combine(DatenbankPfad, X)) Then
-                        Directory.CreateDirectory(System.IO.Path.Combine(DatenbankPfad, X))
+                    If Not Directory.Exists(System.IO.Path.Combine(Sicherungsordner, X)) Then
+                        Directory.CreateDirectory(System.IO.Path.Combine(Sicherungsordner, X))
                     End If
 
                     'Kopieren nach Datensicherung
-                    FileCopy(Pfad, System.IO.Path.Combine(DatenbankPfad, Dateiname))
+                    FileCopy(Pfad, System.IO.Path.Combine(Sicherungsordner, Dateiname))
                 End If
             Next
 
-            Dim Dateiendung As String
+            Dim ZipDateiname As String
 
-            Dateiendung = "Smart_Sicherung_" & Environment.MachineName & "_" & Now.ToShortDateString & ".zip"
-            If File.Exists(System.IO.Path.Combine(FolderBrowserDialog1.SelectedPath, Dateiendung)) Then File.Delete(System.IO.Path.Combine(FolderBrowserDialog1.SelectedPath, Dateiendung))
+            ZipDateiname = "Smart_Sicherung_" & Environment.MachineName & "_" & Now.ToShortDateString & ".zip"
+            If File.Exists(System.IO.Path.Combine(FolderBrowserDialog1.SelectedPath, ZipDateiname)) Then File.Delete(System.IO.Path.Combine(FolderBrowserDialog1.SelectedPath, ZipDateiname))
 
             Try
-                System.IO.Compression.ZipFile.CreateFromDirectory(DatenbankPfad, System.IO.Path.Combine(FolderBrowserDialog1.SelectedPath, Dateiendung), CompressionLevel.Optimal, False, System.Text.Encoding.GetEncoding(850))
-                Call EventLog("Datensicherung " & Dateiendung)
+                System.IO.Compression.ZipFile.CreateFromDirectory(Sicherungsordner, System.IO.Path.Combine(FolderBrowserDialog1.SelectedPath, ZipDateiname), CompressionLevel.Optimal, False, System.Text.Encoding.GetEncoding(850))
+                Call EventLog("Datensicherung " & ZipDateiname)
                 Datensicherung = True
             Catch ex As Exception
                 Call MessageBoxOwn("Es ist ein Problem bei der Datensicherung aufgetreten:" & vbCrLf & vbCrLf & ex.Message, "Fehler", MessageBoxButtons.OK)
@@ -286,8 +286,8 @@ Partial Public Class FRM_System
         End If
 
         IsInProgress = True
-        Dim bytesIn As Double = Double.Parse(e.BytesReceived.ToString())
-        Dim totalBytes As Double = Double.Parse(e.TotalBytesToReceive.ToString())
+        Dim bytesIn As Double = CDbl(e.BytesReceived)
+        Dim totalBytes As Double = CDbl(e.TotalBytesToReceive)
         Dim percentage As Double = bytesIn / totalBytes * 100
 
         Call Warte(0.1)

@@ -78,7 +78,7 @@ Module MDL_Email
 
                 smtp.UseBestLogin(benutzer, passwort)
 
-                Dim status = smtp.SendMessage(mail)
+                smtp.SendMessage(mail)
 
                 smtp.Close()
 
