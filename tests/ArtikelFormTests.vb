@@ -1,6 +1,6 @@
 Imports Xunit
 
-''' <summary>Job 14: the articles dialog.</summary>
+''' <summary>The articles dialog.</summary>
 Public Class ArtikelFormTests
     Inherits TestBasis
 

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Runtime.ExceptionServices
 Imports Xunit
 
-''' <summary>Issue 5: reports (job 15) and sending reports and invoices by e-mail (job 13).</summary>
+''' <summary>Reports and sending reports and invoices by e-mail.</summary>
 Public Class BerichtTests
     Inherits TestBasis
 

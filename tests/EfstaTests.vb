@@ -20,7 +20,7 @@ Friend NotInheritable Class EfstaDienst
         WarteBis(Function()
                      Try
                          Using Verbindung As New TcpClient
-                             Verbindung.Connect(IPAddress.Loopback, 5618)
+                             Verbindung.Connect(IPAddress.Loopback, EFSTA_Port)
                              Return True
                          End Using
                      Catch ex As SocketException
@@ -35,7 +35,7 @@ Friend NotInheritable Class EfstaDienst
     End Sub
 End Class
 
-''' <summary>Issue 6: fiscal signing with the EFSTA service (job 17 fiscal, job 18 signing).</summary>
+''' <summary>Fiscal signing with the EFSTA service.</summary>
 Public Class EfstaTests
     Inherits TestBasis
 

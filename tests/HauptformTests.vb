@@ -1,7 +1,7 @@
 Imports System.Net.Sockets
 Imports Xunit
 
-''' <summary>The main window: device slots (job 2) and the PIN protection of its dialogs (job 4).</summary>
+''' <summary>The main window: device slots and the PIN protection of its dialogs.</summary>
 Public Class HauptformTests
     Inherits TestBasis
 

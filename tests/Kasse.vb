@@ -6,7 +6,7 @@ Imports System.Text.RegularExpressions
 Imports Xunit
 
 ''' <summary>
-''' The shop of the ordering issue and a phone that talks to the program's real web server.
+''' A test shop and a phone that talks to the program's real web server.
 ''' </summary>
 Friend Module Kasse
 

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Xunit
 
-''' <summary>Issue 7: the licence panel and its online extension, support, local booking (jobs 3, 5, 17).</summary>
+''' <summary>The licence panel and its online extension, support, local booking.</summary>
 Public Class LizenzTests
     Inherits TestBasis
 

@@ -20,9 +20,9 @@ Public Class PersistenzTests
         Assert.Equal(3, Benutzer(1).Rechte)
         Assert.Equal("Cola", Artikel(101).Artikelbezeichnung)
         Assert.Equal(3.5, Artikel(101).Preis)
-        Assert.Equal(20.0, Artikel(101).Steuer)
+        Assert.Equal(SteuerA, Artikel(101).Steuer)
         Assert.Equal("Getränke", Artikelgruppen(2).Name)
-        Assert.Equal(10.0, Artikelgruppen(2).Steuer)
+        Assert.Equal(SteuerB, Artikelgruppen(2).Steuer)
         Assert.Equal("BLUE", Artikelgruppen(2).Farbe)
         Assert.Equal("Gruppe 3", Artikelgruppen(3).Name)
     End Sub

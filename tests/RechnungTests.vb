@@ -2,8 +2,8 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' Issue 4: invoices from the phone (jobs 11, 12), the sales database, reprints and cancellations
-''' (job 16) and the finance export. Table 5 holds 2 Cola 3,50 (20 %) and 1 Schnitzel 12,90 (10 %).
+''' Invoices from the phone, the sales database, reprints and cancellations and the finance export.
+''' Table 5 holds 2 Cola 3,50 (20 %) and 1 Schnitzel 12,90 (10 %).
 ''' </summary>
 Public Class RechnungTests
     Inherits TestBasis
@@ -344,7 +344,7 @@ Public Class RechnungTests
     ''' 127.0.0.1:5618, runs Aktion and drops the connection (the invoice gets the outage text).
     ''' </summary>
     Private Shared Sub BeiDerNaechstenSignatur(Aktion As Action)
-        Dim Dienst As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 5618)
+        Dim Dienst As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, EFSTA_Port)
         Dienst.Start()
         Dim t As New Threading.Thread(Sub()
                                           Using Verbindung As Net.Sockets.TcpClient = Dienst.AcceptTcpClient()

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Xunit
 
-''' <summary>Job 1: the start of the program (ProgrammStart, as MyApplication_Startup calls it).</summary>
+''' <summary>The start of the program (ProgrammStart, as MyApplication_Startup calls it).</summary>
 Public Class StartTests
     Inherits TestBasis
 

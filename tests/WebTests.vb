@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-''' <summary>Issue 3, jobs 7 to 12: the pages a phone gets from the program's web server.</summary>
+''' <summary>The pages a phone gets from the program's web server.</summary>
 Public Class WebTests
     Inherits TestBasis
 

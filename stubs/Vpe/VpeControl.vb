@@ -33,7 +33,7 @@ Namespace IDEALSoftware.VpeProfessional
         Public Const VFREE As Double = -1
 
         Private Const LineWidth As Integer = 48
-        Private Const CharsPerCm As Double = 48 / 7.2
+        Private Const CharsPerCm As Double = LineWidth / 7.2
         ''' <summary>Boxes whose y differs by less than this (cm) share one text line.</summary>
         Private Const RowTolerance As Double = 0.1
         Private Const CmPerPoint As Double = 0.0353
